@@ -1,0 +1,124 @@
+Imports System.Net.NetworkInformation
+Imports System.Runtime.CompilerServices
+Imports System.Windows.Forms
+Imports System.Xml.Linq
+
+''' <summary>
+''' Edge Controller information holder
+''' </summary>
+Public Class EdgeController
+    Public ReadOnly Property SW As String
+    Public ReadOnly Property ManagementIP As String
+    Public ReadOnly Property Base As Integer
+    Public ReadOnly Property Slot As Integer
+    Public ReadOnly Property ModulesStatus As XElement
+    Public ReadOnly Property ModulesSettings As XElement
+
+    Private Sub New()
+
+    End Sub
+
+    Public Sub New(modules_settings As XElement,
+                   Optional modules_status As XElement = Nothing,
+                   Optional status As XElement = Nothing)
+
+        Me.ModulesSettings = modules_settings
+        Me.ModulesStatus = modules_status
+
+        If status IsNot Nothing Then
+            Me.SW = status...<swversion>.Value
+        End If
+
+        ' Any other root name leaves ManagementIP empty and Base and Slot at zero.
+        If modules_settings.Name.LocalName = "module_settings" Then
+            For Each el As XElement In modules_settings.Elements("settings")
+                ' The address, base and slot come only from a childless "settings" element reading
+                ' "settings not available"; if several match, the last one wins.
+                If el.HasElements = False AndAlso el.Value.Trim = "settings not available" Then
+                    Me.ManagementIP = el.@mainip
+
+                    Dim sBase As String = el.@base
+                    ' A missing or non-numeric attribute leaves Base at zero.
+                    Integer.TryParse(sBase, Me.Base)
+
+                    Dim sSlot As String = el.@slot
+                    Integer.TryParse(sSlot, Me.Slot)
+
+                End If
+            Next
+
+        End If
+
+    End Sub
+
+End Class
+
+Public Class EdgePAL
+    Private ReadOnly m_rootstat As XElement
+    Private ReadOnly m_rootsett As XElement
+    ReadOnly Property MB As TalvirioModuleBase
+
+    Public ReadOnly Property Inputs As List(Of SingleChannelInputIPRX)
+        Get
+
+
+            Dim ipRxSettElements = m_rootsett?.Elements("ip_receive").Elements("ip_rx")
+            Dim ipRxStattElements = m_rootstat?.Elements("ip_rx").Elements("channel")
+            ' Returns Nothing, not an empty list, when either side has no channels.
+            If ipRxSettElements?.Count = 0 OrElse
+               ipRxStattElements?.Count = 0 _
+            Then
+                Return Nothing
+            End If
+
+            ' Channels are paired by their num attribute; a channel missing from either side is
+            ' dropped, and a repeated num yields several entries.
+            Dim selectedValues = (
+                From setEl As XElement In ipRxSettElements
+                From statEl As XElement In ipRxStattElements
+                Where setEl.@num = statEl.@num
+                Let inp = New SingleChannelInputIPRX(statEl, setEl)
+                Select inp)
+
+            Dim list As List(Of SingleChannelInputIPRX) = selectedValues?.ToList
+
+            Return list
+        End Get
+    End Property
+
+    Public ReadOnly Property Outputs As List(Of SingleChannelOutputPAL)
+        Get
+            Dim tvServiceSettElements = m_rootsett?.Elements("tv_service").Elements("service")
+            Dim tvRfSettElements = m_rootsett?.Elements("tv_rf").Elements("rf")
+            Dim outputStattElements = m_rootstat?.Elements("output").Elements("channel")
+            If tvRfSettElements?.Count = 0 OrElse
+               outputStattElements?.Count = 0 _
+            Then
+                Return Nothing
+            End If
+
+            ' Only enabled channels are kept, in ascending frequency order.
+            Dim selectedValues = (
+                From chEl As XElement In outputStattElements
+                From rfEl As XElement In tvRfSettElements
+                Where chEl.@num = rfEl.@num
+                Let palChannel = New SingleChannelOutputPAL(chEl, rfEl)
+                Where palChannel.Enabled
+                Order By palChannel.Frequency
+                Select palChannel)
+
+            Dim list As List(Of SingleChannelOutputPAL) = selectedValues?.ToList
+
+            Return list
+        End Get
+    End Property
+
+    Public Sub New(mb3 As TalvirioModuleBase)
+        MB = mb3
+        ' An empty placeholder element stands in when there is no module base or root, so Inputs
+        ' and Outputs return Nothing instead of failing.
+        m_rootstat = If(MB?.m_rootStatus, New XElement("test"))
+        m_rootsett = If(MB?.m_rootSettings, New XElement("test"))
+    End Sub
+
+End Class

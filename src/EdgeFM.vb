@@ -1,0 +1,74 @@
+Option Explicit On
+Option Strict On
+Public Class EdgeFM
+    Private ReadOnly m_rootstat As XElement
+    Private ReadOnly m_rootsett As XElement
+    Private _MB As TalvirioModuleBase
+    Public ReadOnly Property MB As TalvirioModuleBase
+        Get
+            Return _MB
+        End Get
+    End Property
+
+    Public ReadOnly Property Inputs As List(Of SingleChannelInputIPRX)
+        Get
+            Dim inps As IEnumerable(Of XElement) =
+                m_rootsett?.Elements("ip_receive").Elements("ip_rx")
+
+            Dim sstatEls As IEnumerable(Of XElement) =
+                m_rootstat?.Elements("ip_rx").Elements("channel")
+
+            ' When either side has no channels, this returns Nothing rather than an empty list.
+            If inps?.Count = 0 OrElse sstatEls?.Count = 0 Then
+                Return Nothing
+            End If
+
+
+            ' Pairs by num in settings order. A repeated num yields one entry per matching pair,
+            ' and a missing num matches an empty one.
+            Dim qq =
+                (From setEl In inps
+                 From statEl In sstatEls
+                 Where setEl.@num = statEl.@num
+                 Let inp = New SingleChannelInputIPRX(statEl, setEl)
+                 Select inp)?.ToList
+
+
+            Return qq
+        End Get
+    End Property
+
+    Public ReadOnly Property Outputs As List(Of SingleChannelOutputFM)
+        Get
+            Dim inps As IEnumerable(Of XElement) =
+                m_rootsett?.Elements("fm_service").Elements("channel")
+
+            Dim sstatEls As IEnumerable(Of XElement) =
+                m_rootstat?.Elements("output").Elements("channel")
+
+            If inps?.Count = 0 OrElse sstatEls?.Count = 0 Then
+                Return Nothing
+            End If
+
+
+            Dim qq =
+                (From setEl In inps
+                 From statEl In sstatEls
+                 Where setEl.@num = statEl.@num
+                 Let out = New SingleChannelOutputFM(statEl, setEl)
+                 Select out)?.ToList
+
+
+            Return qq
+        End Get
+    End Property
+
+    Public Sub New(mb3 As TalvirioModuleBase)
+        Me._MB = mb3
+        ' A missing module or root becomes an empty element, so both roots are never Nothing and
+        ' the properties below see empty sequences.
+        m_rootstat = If(MB?.m_rootStatus, <test></test>)
+        m_rootsett = If(MB?.m_rootSettings, <test></test>)
+    End Sub
+
+End Class
