@@ -49,6 +49,4 @@ Partial Class Form1
     Private WithEvents BindingSourceOutputFM As BindingSource
     Private WithEvents BindingSourceOutputPAL As BindingSource
 
-
-    Private Property IsEditModeM3U As Boolean
 End Class

@@ -7,12 +7,6 @@ Partial Public Class Form1
 
 #Region "Properties"
 
-    Private Property BindingSourceOutputSPTS As BindingSource
-    Private Property BindingSourceOutputStreamer As BindingSource
-    Private Property BindingSourceInputDVB As BindingSource
-    Private Property BindingSourceOutputQAM As BindingSource
-    Private Property BindingSourceOutputFM As BindingSource
-    Private Property BindingSourceOutputPAL As BindingSource
 
 
 #End Region

@@ -59,6 +59,9 @@ Public MustInherit Class HelperEnum
         U158
         U174
         U194
+        U186
+        U126
+        U127
     End Enum
 
     Enum RFInput As Integer

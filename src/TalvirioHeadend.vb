@@ -445,7 +445,7 @@ Public Class TalvirioHeadend
         For Each ams In queryIPTX
             Dim displayname = ams.DisplayName
             Dim ip = ams.ManagementIP
-            For Each input In ams.EdgeStreamer.DVBInputs
+            For Each input As SingleChannelInputDVB In ams.EdgeStreamer.DVBInputs
                 If input.Enabled Then
                     num += 1
                     Dim row = t.NewRow()
