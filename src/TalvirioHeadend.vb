@@ -164,7 +164,7 @@ Public Class TalvirioHeadend
             sb.Append("Yet continue?")
             Dim dr = MessageBox.Show(sb.ToString(), $"Add {XC4.ModuleBases(0).DisplayName}", MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
             If dr <> DialogResult.OK Then
-                XC4.ModuleBases.Remove(XC4.ModuleBases.LastOrDefault())
+                m_modules.RemoveRange(m_modules.Count - XC4.ModuleBases.Count, XC4.ModuleBases.Count)
                 Return
             End If
         End If

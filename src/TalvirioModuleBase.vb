@@ -81,11 +81,12 @@ Public Class TalvirioModuleBase
         Get
             If String.IsNullOrEmpty(Me.DeviceName) Then Return ModuleType.Unknown
             ' Takes the model code from the end of the device name: "U", a 1 or 2, two digits, an
-            ' optional hyphen, then an optional X or C. For example "U100-C" gives "U100C". With
-            ' no match the text is empty, TryParse fails and the zero value is returned.
+            ' optional hyphen, then an optional X or C. Only a C stays part of the code: "U100-C"
+            ' gives "U100C" and "U144-X" gives "U144". With no match the text is empty, TryParse
+            ' fails and the zero value is returned.
             Dim match = Regex.Match(DeviceName, "(U[1-2]\d{2})[-]?(X|C)?$")
             Dim ret As ModuleType
-            [Enum].TryParse(Of ModuleType)(match.Groups(1).Value & match.Groups(2).Value, ret)
+            [Enum].TryParse(Of ModuleType)(match.Groups(1).Value & match.Groups(2).Value.Replace("X", ""), ret)
             Return ret
         End Get
     End Property
