@@ -200,6 +200,8 @@ Public Class XmlContainer
         Catch e As Exception
             MsgBox($"Could not load XML. {vbCrLf}{vbCrLf}Reason:{vbCrLf}{e.Message}{vbCrLf}{vbCrLf}Source: {e.Source}", vbCritical)
             Return Nothing
+        Finally
+            stream.Close()
         End Try
     End Function
     Private Sub ControllerXml_Loaded() Handles Me.ControllerXmlsLoaded
