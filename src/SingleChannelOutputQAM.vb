@@ -157,9 +157,9 @@ Public Class SingleChannelOutputQAM
                          Select inp
             Dim singlechannel = inputs?.Where(Function(el) el.AliasFull = Me.AliasFull).First()
             If usedmain Then
-                Return singlechannel.IPsA
+                Return If(singlechannel.IPsA, New List(Of String) From {"n.a."})
             Else
-                Return singlechannel.IPsB
+                Return If(singlechannel.IPsB, New List(Of String) From {"n.a."})
             End If
         Catch ex As Exception
             Return New List(Of String) From {"n.a."}
