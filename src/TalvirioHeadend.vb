@@ -296,11 +296,8 @@ Public Class TalvirioHeadend
             Return t
         End If
         Dim numOutputIPTXOverall = 0
-        ' The query is deferred: Count and the loop each run it again over Modules.
+        ' The query is deferred: the loop runs it over Modules.
         Dim queryIPTX = From m In Modules Where m.SubCategory = HelperEnum.ModuleSubCategory.EdgeStreamer Select m
-        If queryIPTX.Count = 0 Then
-            Return t
-        End If
         numOutputIPTXOverall = 0
         For Each ams In queryIPTX
             Dim dispname = ams.DisplayName
@@ -544,8 +541,8 @@ Public Class TalvirioHeadend
                 Dim sid = New List(Of String)()
                 Dim stype = New List(Of String)()
                 ' Stay 0 when ActualOutput is Nothing.
-                Dim tsid As Integer
-                Dim onid As Integer
+                Dim tsid As Integer = 0
+                Dim onid As Integer = 0
                 If Not output.ActualOutput Is Nothing Then
                     tsid = output.ActualOutput.TSID
                     onid = output.ActualOutput.ONID
