@@ -284,7 +284,11 @@ Partial Public Class Form1
     End Sub
     Private Sub BindingSourcesAssignToNothing()
         BindingSourceOutputStreamer.DataSource = Nothing
+        ' Under Mono the SPTS grid fails to keep its current cell on the new-row line when its list
+        ' is dropped, so that line is away meanwhile.
+        DataGridViewSPTS.AllowUserToAddRows = False
         BindingSourceOutputSPTS.DataSource = Nothing
+        DataGridViewSPTS.AllowUserToAddRows = True
         BindingSourceInputDVB.DataSource = Nothing
         BindingSourceOutputQAM.DataSource = Nothing
         BindingSourceOutputFM.DataSource = Nothing
