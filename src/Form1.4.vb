@@ -325,8 +325,8 @@ Partial Public Class Form1
         End If
         Dim m3u As New M3UObject
         m3u.LoadM3U()
-        ' An M3U with no services stops here, before the current table is replaced.
-        If m3u.Services?.Count < 1 Then Exit Sub
+        ' An M3U with no services, or none loaded, stops here, before the current table is replaced.
+        If If(m3u.Services?.Count, 0) < 1 Then Exit Sub
 
         ' From here the SPTS grid shows the loaded M3U table instead of AH.OutputSPTS, until the
         ' binding sources are pointed back at the headend.
@@ -378,10 +378,10 @@ Partial Public Class Form1
                     If String.IsNullOrEmpty(value) Then
                         cell.Value = "service"
                     End If
-                    ' A name longer than 40 characters is cut to its first 39. For example, 45
-                    ' characters become 39.
+                    ' A name longer than 40 characters is cut to its first 40. For example, 45
+                    ' characters become 40.
                     If value.Length > 40 Then
-                        cell.Value = value.Substring(0, 39)
+                        cell.Value = value.Substring(0, 40)
                     End If
                 Case .Columns("Protocol").Index
                     ' Case is ignored here, and the value keeps the casing the user typed.
@@ -397,9 +397,8 @@ Partial Public Class Form1
                 Case .Columns("TSID").Index, .Columns("ONID").Index, .Columns("SID").Index
                     If num < 0 Or num > 65535 Then cell.Value = 0
                 Case .Columns("ServiceType").Index
-                    ' The pattern only needs a word boundary after the digits and has no anchor at
-                    ' the start. "25" and "31" pass, but so does "11", because it ends in "1".
-                    If Regex.IsMatch(value, "1\b|2\b|25\b|31\b") Then
+                    ' Only 1, 2, 25 and 31 pass as they are; anything else, 0 included, becomes 0.
+                    If Regex.IsMatch(value, "^(1|2|25|31)$") Then
                         cell.Value = value
                     Else
                         cell.Value = 0
