@@ -137,6 +137,7 @@ Partial Public Class Form1
 
         ' Some data sources are using references of upper data sources
         BindingSourceOutputSPTS.DataSource = AH.OutputSPTS
+        DataGridViewSPTS.AllowUserToAddRows = True
 
         DataGridViewsAssignToBindingSources()
 
@@ -315,6 +316,7 @@ Partial Public Class Form1
 
         ' Some data sources are using references of upper data sources
         BindingSourceOutputSPTS.DataSource = AH.OutputSPTS
+        DataGridViewSPTS.AllowUserToAddRows = True
 
 
     End Sub

@@ -154,17 +154,23 @@ Partial Public Class Form1
 
     Private Sub ButtonFilterM3U_Click(sender As Object, e As EventArgs) Handles ButtonFilterM3U.Click
         ' While checked, the filter result decides whether the button stays checked. Unchecking it
-        ' drops the filter.
+        ' drops the filter. The new-row line is away meanwhile, as in TextBoxSearchM3U_TextChanged.
+        DataGridViewSPTS.AllowUserToAddRows = False
         If ButtonFilterM3U.Checked = True Then
             ButtonFilterM3U.Checked = HelperFunctions.FilterNameInSPTS(BindingSourceOutputSPTS, TextBoxSearchM3U.Text)
         Else
             BindingSourceOutputSPTS.RemoveFilter()
         End If
+        DataGridViewSPTS.AllowUserToAddRows = True
     End Sub
 
     Private Sub TextBoxSearchM3U_TextChanged(sender As Object, e As EventArgs) Handles TextBoxSearchM3U.TextChanged
-        ' The filter is reapplied on every edit, and the check mark follows its result.
+        ' The filter is reapplied on every edit, and the check mark follows its result. Under Mono
+        ' the SPTS grid overflows its stack when a filter leaves it with only its new-row line and
+        ' the rows come back, so that line is away meanwhile.
+        DataGridViewSPTS.AllowUserToAddRows = False
         ButtonFilterM3U.Checked = HelperFunctions.FilterNameInSPTS(BindingSourceOutputSPTS, TextBoxSearchM3U.Text)
+        DataGridViewSPTS.AllowUserToAddRows = True
     End Sub
     Private Sub TextBoxSearchM3U_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBoxSearchM3U.KeyDown
         If e.KeyCode = Keys.Space Then
@@ -285,10 +291,10 @@ Partial Public Class Form1
     Private Sub BindingSourcesAssignToNothing()
         BindingSourceOutputStreamer.DataSource = Nothing
         ' Under Mono the SPTS grid fails to keep its current cell on the new-row line when its list
-        ' is dropped, so that line is away meanwhile.
+        ' is dropped, and adds an empty row when a new list comes in under that line; the line is
+        ' away until the callers have put the new list in.
         DataGridViewSPTS.AllowUserToAddRows = False
         BindingSourceOutputSPTS.DataSource = Nothing
-        DataGridViewSPTS.AllowUserToAddRows = True
         BindingSourceInputDVB.DataSource = Nothing
         BindingSourceOutputQAM.DataSource = Nothing
         BindingSourceOutputFM.DataSource = Nothing
@@ -301,6 +307,7 @@ Partial Public Class Form1
 
         BindingSourceOutputStreamer.DataSource = AH.OutputIPStreams
         BindingSourceOutputSPTS.DataSource = AH.OutputSPTS
+        DataGridViewSPTS.AllowUserToAddRows = True
         BindingSourceInputDVB.DataSource = AH.InputStreamer
         BindingSourceOutputQAM.DataSource = AH.OutputQAM
         BindingSourceOutputFM.DataSource = AH.OutputFM
@@ -330,7 +337,11 @@ Partial Public Class Form1
 
         ' From here the SPTS grid shows the loaded M3U table instead of AH.OutputSPTS, until the
         ' binding sources are pointed back at the headend.
+        ' The new-row line is away while the list changes, as in BindingSourcesAssignToNothing.
+        DataGridViewSPTS.AllowUserToAddRows = False
+        BindingSourceOutputSPTS.DataSource = Nothing
         BindingSourceOutputSPTS.DataSource = m3u.ToTable
+        DataGridViewSPTS.AllowUserToAddRows = True
         DataGridViewSPTS.DataSource = BindingSourceOutputSPTS
         ' Setting the port selection runs the visibility handler for the columns of the newly
         ' bound table.
