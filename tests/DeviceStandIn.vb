@@ -11,10 +11,15 @@ Friend Module DeviceStandIn
     Public Const ModuleIP As String = "10.77.0.3"
 
     ''' <summary>
-    ''' XmlContainer.LoadXmls(ip) as the Read device button calls it. A stand-in that does not answer
-    ''' fails the test here, before the program's read would end in a message box.
+    ''' XmlContainer.LoadXmls(ip) as the Read device button calls it. A stand-in that is not started or
+    ''' does not answer fails the test here, before the program's read would end in a message box.
     ''' </summary>
     Public Function ReadIP(ip As String) As XmlContainer
+        ' Without the stand-in's link (made by stubs/device/serve) these addresses would go out to
+        ' the network: no request is sent then.
+        If Not Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces().Any(Function(n) n.Name = "tvr-host") Then
+            Throw New InvalidOperationException("The device stand-in is not started: bash stubs/device/serve start")
+        End If
         Using client As New Net.WebClient
             client.DownloadString($"http://{ip}/status.xml")
         End Using
@@ -52,6 +57,22 @@ Friend Module DeviceStandIn
             GetType(TalvirioHeadend).GetField("m_ctrl", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(ah, ctrl)
         End If
         Return ah
+    End Function
+
+    ''' <summary>
+    ''' Form1 with the stand-in's controller loaded as its DeviceAdded handler does. It then opens each
+    ''' table's page from the navigation, which binds its grid, and ends on the M3U EDIT page.
+    ''' </summary>
+    Public Function LoadedForm() As Form1
+        Dim form As New Form1()
+        form.Show()
+        form.AH = ControllerHeadend()
+        GetType(Form1).GetMethod("AH_DeviceAdded", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, Nothing)
+        For Each page As TreeNode In form.TreeViewNavigation.Nodes(0).Nodes.Cast(Of TreeNode).Concat(form.TreeViewNavigation.Nodes(1).Nodes.Cast(Of TreeNode))
+            form.TreeViewNavigation.SelectedNode = page
+            Application.DoEvents()
+        Next
+        Return form
     End Function
 
     ''' <summary>

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' Jobs 5 to 13: the headend tables and their exports, on the stand-in's controller; and the rules
 ''' the tables rest on.
@@ -74,22 +72,6 @@ Public Class HeadendTableTests
             "2|ok|Das Erste HD|K05|175.25|B/G|10301|5101|5101|5102|U116 PAL|10.77.1.16"},
             Rows(ControllerHeadend().OutputPAL))
     End Sub
-
-    ''' <summary>
-    ''' Loads the stand-in's controller into Form1 as its DeviceAdded handler does, then opens each
-    ''' table's page from the navigation, which binds its grid.
-    ''' </summary>
-    Private Shared Function LoadedForm() As Form1
-        Dim form As New Form1()
-        form.Show()
-        form.AH = ControllerHeadend()
-        GetType(Form1).GetMethod("AH_DeviceAdded", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, Nothing)
-        For Each page As TreeNode In form.TreeViewNavigation.Nodes(0).Nodes
-            form.TreeViewNavigation.SelectedNode = page
-            Application.DoEvents()
-        Next
-        Return form
-    End Function
 
     <Fact>
     Public Sub ExportToClipboard_CopiesEachTable()

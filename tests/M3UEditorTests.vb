@@ -24,21 +24,9 @@ Public Class M3UEditorTests
         Return dgv.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells(name).Value.ToString()).ToArray()
     End Function
 
-    ''' <summary>
-    ''' Form1 with the stand-in's controller loaded as its DeviceAdded handler does, on the M3U EDIT page.
-    ''' </summary>
-    Private Shared Function EditorForm() As Form1
-        Dim form As New Form1()
-        form.Show()
-        form.AH = ControllerHeadend()
-        GetType(Form1).GetMethod("AH_DeviceAdded", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, Nothing)
-        form.TreeViewNavigation.SelectedNode = form.TreeViewNavigation.Nodes(1).Nodes(0)
-        Return form
-    End Function
-
     <Fact>
     Public Sub Editor_ShowsSPTSStreams_DataportView_SearchAndCellRules()
-        Using form = EditorForm()
+        Using form = LoadedForm()
             Dim dgv = form.DataGridViewSPTS
             Assert.Equal({"Das Erste HD ", "Bayern 3 ", "Rai 1 ", "tagesschau24 ", "unassigned", "ZDF HD "}, Column(dgv, "Name").Take(6))
 
@@ -82,7 +70,7 @@ Public Class M3UEditorTests
         Assert.Equal({"100", "101", "102", "103", "104", "105"}, Column(dgv, "Nr"))
         dgv.FindForm().Dispose()
 
-        Using form = EditorForm()
+        Using form = LoadedForm()
             form.ButtongMoveRadioToEnd.PerformClick()
             Dim rows = form.DataGridViewSPTS.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Cells("Name").Value IsNot DBNull.Value AndAlso Not r.IsNewRow)
             Assert.Equal({"1. Das Erste HD ", "2. Rai 1 ", "3. tagesschau24 ", "4. unassigned", "5. ZDF HD ", "6. Bayern 3 "},
