@@ -28,7 +28,7 @@ Public Class M3UEditorTests
     Public Sub Editor_ShowsSPTSStreams_DataportView_SearchAndCellRules()
         Using form = LoadedForm()
             Dim dgv = form.DataGridViewSPTS
-            Assert.Equal({"Das Erste HD ", "Bayern 3 ", "Rai 1 ", "tagesschau24 ", "unassigned", "ZDF HD "}, Column(dgv, "Name").Take(6))
+            Assert.Equal({"Das Erste HD ", "Bayern 3 ", "Rai 1 ", "tagesschau24 ", "unassigned", "ZDF HD "}, Column(dgv, "Name"))
 
             form.ComboBoxDataport.SelectedIndex = 1
             Assert.True(dgv.Columns("IP A").Visible)
@@ -41,10 +41,10 @@ Public Class M3UEditorTests
 
             form.TextBoxSearchM3U.Text = "ra"
             Assert.True(form.ButtonFilterM3U.Checked)
-            Assert.Equal({"Rai 1 "}, Column(dgv, "Name").Where(Function(n) n <> ""))
+            Assert.Equal({"Rai 1 "}, Column(dgv, "Name"))
             form.TextBoxSearchM3U.Text = "r"
             Assert.False(form.ButtonFilterM3U.Checked)
-            Assert.Equal(6, Column(dgv, "Name").Count(Function(n) n <> ""))
+            Assert.Equal(6, Column(dgv, "Name").Length)
 
             ' CellValidating as the grid raises it when an edited cell is left.
             Dim validate = Function(columnName As String, value As Object) As Object
@@ -72,9 +72,8 @@ Public Class M3UEditorTests
 
         Using form = LoadedForm()
             form.ButtongMoveRadioToEnd.PerformClick()
-            Dim rows = form.DataGridViewSPTS.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Cells("Name").Value IsNot DBNull.Value AndAlso Not r.IsNewRow)
-            Assert.Equal({"1. Das Erste HD ", "2. Rai 1 ", "3. tagesschau24 ", "4. unassigned", "5. ZDF HD ", "6. Bayern 3 "},
-                         rows.Select(Function(r) $"{r.Cells("Nr").Value}. {r.Cells("Name").Value}"))
+            Assert.Equal({"1", "2", "3", "4", "5", "6"}, Column(form.DataGridViewSPTS, "Nr"))
+            Assert.Equal({"Das Erste HD ", "Rai 1 ", "tagesschau24 ", "unassigned", "ZDF HD ", "Bayern 3 "}, Column(form.DataGridViewSPTS, "Name"))
         End Using
     End Sub
 
