@@ -20,6 +20,20 @@ Public Class M3UEditorTests
         Return dgv
     End Function
 
+    ''' <summary>
+    ''' The playlists that the M3U downloads write from that grid, from data A or, with the A columns
+    ''' hidden, from data B.
+    ''' </summary>
+    Private Shared Function Download(Optional fromDataB As Boolean = False) As M3UObject
+        Dim bs As BindingSource = Nothing
+        Dim dgv = SPTSGrid(bs)
+        dgv.Columns("IP A").Visible = Not fromDataB
+        Dim m3u As New M3UObject
+        m3u.ProcessDataGridView(dgv)
+        dgv.FindForm().Dispose()
+        Return m3u
+    End Function
+
     Private Shared Function Column(dgv As DataGridView, name As String) As String()
         Return dgv.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells(name).Value.ToString()).ToArray()
     End Function
@@ -79,13 +93,8 @@ Public Class M3UEditorTests
 
     <Fact>
     Public Sub Download_SatipAndTvipLeaveOutRowsOffOrInError_PhilipsChannelList()
-        Dim bs As BindingSource = Nothing
-        Dim dgv = SPTSGrid(bs)
-        Dim dataA As New M3UObject
-        dataA.ProcessDataGridView(dgv)
-        dgv.Columns("IP A").Visible = False
-        Dim dataB As New M3UObject
-        dataB.ProcessDataGridView(dgv)
+        Dim dataA = Download()
+        Dim dataB = Download(fromDataB:=True)
 
         Assert.Equal({"#EXTM3U",
                       "#EXTINF:0,1. Das Erste HD ", "udp://239.10.1.1:5000?stype=25&onid=1&tsid=1019&svcid=10301",
@@ -103,21 +112,16 @@ Public Class M3UEditorTests
         Assert.Equal("multicast://239.10.1.2:5000/0/0/0/VBR", channels(1).Element("Multicast").@url)
         Assert.Equal("2", channels(1).Element("Setup").@presetnumber)
         Assert.Equal("Bayern 3 ", channels(1).Element("Setup").@name)
-        dgv.FindForm().Dispose()
     End Sub
 
     <Fact>
     Public Sub Upload_ADownloadedPlaylistLoadsBackWithTheSameServices()
-        Dim bs As BindingSource = Nothing
-        Dim dgv = SPTSGrid(bs)
-        Dim download As New M3UObject
-        download.ProcessDataGridView(dgv)
-        dgv.FindForm().Dispose()
+        Dim playlist = Download()
 
         ' LoadM3U after its file dialog and its header, size and count checks.
         Dim upload As New M3UObject
         GetType(M3UObject).GetField("m_m3uLines", BindingFlags.Instance Or BindingFlags.NonPublic).
-            SetValue(upload, download.SatipText.Split({vbCrLf}, StringSplitOptions.None).ToList())
+            SetValue(upload, playlist.SatipText.Split({vbCrLf}, StringSplitOptions.None).ToList())
         GetType(M3UObject).GetMethod("CalculateServicesFromStringLines", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(upload, Nothing)
 
         Assert.Equal({"1|Das Erste HD |udp|239.10.1.1|5000|ok|0.0.0.0|0|off|1019|1|10301|25|n.a|n.a",
