@@ -188,8 +188,9 @@ Partial Public Class Form1
 
             ButtonReadDevice.Enabled = True
 
-            ' The address is saved only when ControllerLoaded is set. A read that throws leaves
-            ' the stored address untouched.
+            ' The address is saved only when this read loaded a controller: ReadDevice clears
+            ' ControllerLoaded first, so a read that fails or is cancelled leaves the stored
+            ' address untouched.
             If AH.ControllerLoaded Then
                 SaveLastSuccessedControllerIP(IP)
             End If

@@ -26,7 +26,8 @@ Public Class TalvirioHeadend
     ''' </summary>
     Public Status As String
     ''' <summary>
-    ''' True after a controller load, False after a load of single modules.
+    ''' True after a controller load, False after a load of single modules. A read via IP clears it
+    ''' first, so it stays False when that read fails or is cancelled.
     ''' </summary>
     Public Property ControllerLoaded As Boolean
     Public ReadOnly Property Controller As EdgeController
@@ -87,6 +88,7 @@ Public Class TalvirioHeadend
         End Get
     End Property
     Public Sub ReadDevice(ip As String)
+        ControllerLoaded = False
         XC4 = New XmlContainer
         XC4.LoadXmls(ip)
     End Sub
@@ -134,7 +136,7 @@ Public Class TalvirioHeadend
         Next
         RaiseEvent DeviceAdded()
         ' Set after DeviceAdded is raised, so DeviceAdded handlers still read the value left by
-        ' the previous load.
+        ' the previous load (False on a read via IP).
         ControllerLoaded = True
         MsgBox("TALVIRIO Controller U100-C loaded", MsgBoxStyle.Information + MsgBoxStyle.OkOnly)
     End Sub
