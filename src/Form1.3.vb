@@ -86,6 +86,10 @@ Partial Public Class Form1
 
         TextBoxIP.Size = New Size(140 * DPIFactor, TextBoxIP.Size.Height)
         TextBoxSearchM3U.Size = New Size(120 * DPIFactor, TextBoxSearchM3U.Size.Height)
+        ' Mono's tool strips size a text box to its text and ignore the widths above (the empty
+        ' search box is 1 px wide); a minimum width on the hosted boxes keeps them there.
+        TextBoxIP.TextBox.MinimumSize = New Size(140 * DPIFactor, 0)
+        TextBoxSearchM3U.TextBox.MinimumSize = New Size(120 * DPIFactor, 0)
 
         With ComboBoxDataport
             .Size = New Size(110 * DPIFactor, ComboBoxDataport.Height)
@@ -119,6 +123,9 @@ Partial Public Class Form1
             .Size = New Size(170 * DPIFactor, .Height)
         End With
 
+        ' Under Mono a RichTextBox without a window handle drops the formatting of SelectedRtf, and
+        ' the About page is still hidden here, so its handle is created first.
+        Dim aboutHandle As IntPtr = RichTextBoxAboutApp.Handle
         RichTextBoxAboutApp.SelectedRtf = My.Resources.aboutapp
         RichTextBoxAppInfo.Text = TextInfoApp()
 
@@ -461,6 +468,7 @@ Partial Public Class Form1
         With DataGridViewIPStreams
             .AutoResizeColumns()
             .AutoResizeRows()
+            .FitRowsToPadding()
             .RowHeadersWidth = 32 * DPIFactor
 
             If .Columns.Count > 0 Then
@@ -494,6 +502,7 @@ Partial Public Class Form1
         With DataGridViewSPTS
             .AutoResizeColumns()
             .AutoResizeRows()
+            .FitRowsToPadding()
             .RowHeadersWidth = 32 * DPIFactor
 
             ' Rows are colored only when the grid has at least two rows.
@@ -528,6 +537,7 @@ Partial Public Class Form1
         With DataGridViewDVBInputs
             .AutoResizeColumns()
             .AutoResizeRows()
+            .FitRowsToPadding()
             .RowHeadersWidth = 32 * DPIFactor
 
             ' Like the SPTS grid, a single-row grid gets no coloring, but the clipboard button
@@ -566,6 +576,7 @@ Partial Public Class Form1
 
             .AutoResizeColumns()
             .AutoResizeRows()
+            .FitRowsToPadding()
             .RowHeadersWidth = 32 * DPIFactor
 
             If .Rows.Count > 1 Then

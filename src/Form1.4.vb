@@ -15,6 +15,7 @@ Partial Public Class Form1
         With DataGridViewFMOutput
             .AutoResizeColumns()
             .AutoResizeRows()
+            .FitRowsToPadding()
             ' The header width grows in whole steps of DPIFactor: 32 pixels at factor 1, 64 at
             ' factor 2.
             .RowHeadersWidth = 32 * DPIFactor
@@ -48,6 +49,7 @@ Partial Public Class Form1
         With DataGridViewOutputPAL
             .AutoResizeColumns()
             .AutoResizeRows()
+            .FitRowsToPadding()
             .RowHeadersWidth = 32 * DPIFactor
 
             If .Rows.Count > 1 Then

@@ -361,6 +361,21 @@ Public Module HelperExtensions
         Return String.Join(vbCrLf, l)
     End Function
 
+    ''' <summary>
+    ''' Under Mono the auto row height leaves out the cells' padding, and no cell text is drawn when
+    ''' the padded area is lower than one line, so the padding is added to each row there. Rows that
+    ''' a filter brings back are made anew, with no binding event, at the template's height, which
+    ''' therefore takes that of the lowest padded row. On Windows the auto height holds the padding.
+    ''' </summary>
+    <Extension()>
+    Public Sub FitRowsToPadding(dgv As DataGridView)
+        If Type.GetType("Mono.Runtime") Is Nothing OrElse dgv.Rows.Count = 0 Then Return
+        For Each row As DataGridViewRow In dgv.Rows
+            row.Height += dgv.DefaultCellStyle.Padding.Vertical
+        Next
+        dgv.RowTemplate.Height = dgv.Rows.Cast(Of DataGridViewRow).Min(Function(row) row.Height)
+    End Sub
+
 
     Private Function CopyRecursive(n As TreeNode, ByRef lst As List(Of String)) As List(Of String)
 

@@ -84,6 +84,8 @@ Public Class HeadendTableTests
             ' What the copy handler puts on the clipboard: the selected cells without row headers.
             Dim grids = {form.DataGridViewDVBInputs, form.DataGridViewIPStreams, form.DataGridViewQAMOutputs,
                          form.DataGridViewFMOutput, form.DataGridViewOutputPAL}
+            ' Each grid's rows are taller than a line of text in the cells' padding.
+            Assert.All(grids, Sub(dgv) Assert.True(dgv.Rows(0).Height > dgv.DefaultCellStyle.Font.Height + dgv.DefaultCellStyle.Padding.Vertical))
             Dim texts = grids.Select(Function(dgv)
                                          dgv.RowHeadersVisible = False
                                          dgv.SelectAll()

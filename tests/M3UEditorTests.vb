@@ -53,9 +53,13 @@ Public Class M3UEditorTests
             form.ComboBoxDataport.SelectedIndex = 0
             Assert.True(dgv.Columns("IP A").Visible And dgv.Columns("IP B").Visible)
 
+            ' The search box keeps its set width, and the rows a filter brings back their height.
+            Assert.True(form.TextBoxSearchM3U.Width >= 120)
+            Dim rowHeight = dgv.Rows(2).Height
             form.TextBoxSearchM3U.Text = "ra"
             Assert.True(form.ButtonFilterM3U.Checked)
             Assert.Equal({"Rai 1 "}, Column(dgv, "Name"))
+            Assert.Equal(rowHeight, dgv.Rows(0).Height)
             form.TextBoxSearchM3U.Text = "r"
             Assert.False(form.ButtonFilterM3U.Checked)
             Assert.Equal(6, Column(dgv, "Name").Length)

@@ -19,6 +19,11 @@ Public Class StartTests
         Using form As New Form1()
             form.Show()
             Assert.StartsWith("ABOUT THE APPLICATION", form.RichTextBoxAboutApp.Text)
+            ' Shown, the About text keeps the RTF's formatting: a bold heading.
+            form.TreeViewNavigation.SelectedNode = form.TreeViewNavigation.Nodes(2).Nodes(0)
+            Application.DoEvents()
+            form.RichTextBoxAboutApp.Select(0, 5)
+            Assert.True(form.RichTextBoxAboutApp.SelectionFont.Bold)
             Dim info = form.RichTextBoxAppInfo.Text
             Assert.Contains("Version: " & GetType(Form1).Assembly.GetName().Version.ToString(), info)
             Assert.Contains("U144-X", info)
