@@ -192,26 +192,29 @@ Partial Public Class Form1
 
     Private Sub DataGridViewSPTS_KeyDown(sender As Object, e As KeyEventArgs) Handles DataGridViewSPTS.KeyDown
         If e.KeyCode = Keys.Delete Then
-            ' Only a multi-row Delete is handled here. A single row goes through UserDeletingRow
-            ' and its own confirmation.
-            If DataGridViewSPTS.SelectedRows.Count > 1 Then
+            ' Every Delete of selected rows is asked and done here, a single row as well: under Mono
+            ' the grid removes a selected row without raising UserDeletingRow.
+            If DataGridViewSPTS.SelectedRows.Count > 0 Then
                 LastRow = DataGridViewSPTS.SelectedRows(DataGridViewSPTS.SelectedRows.Count - 1)
                 Dim message As String = "Deleting multiple services!"
+                If DataGridViewSPTS.SelectedRows.Count = 1 Then message = "Delete " & LastRow.Cells(1).Value?.ToString
                 If MessageBox.Show("Are you sure?", message, MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation) =
                         DialogResult.OK Then
                     For Each row As DataGridViewRow In DataGridViewSPTS.SelectedRows
                         Try
-                            DataGridViewSPTS.Rows.Remove(row)
+                            ' Through the binding source: under Mono, Rows.Remove on a bound grid
+                            ' drops the grid's row and leaves the data.
+                            BindingSourceOutputSPTS.RemoveAt(row.Index)
                         Catch ex As Exception
                             'skip the LastRow
                         End Try
                     Next
 
-                Else
-                    ' Marking the key handled on Cancel stops the grid from deleting the selection
-                    ' itself. On OK the key is left unhandled.
-                    e.Handled = True
                 End If
+                ' Handled, and with no row left selected (Mono's grid does not look at Handled), the
+                ' grid deletes nothing itself: Cancel keeps the rows and OK asks no second time.
+                e.Handled = True
+                DataGridViewSPTS.ClearSelection()
             End If
         End If
     End Sub
@@ -370,7 +373,19 @@ Partial Public Class Form1
 
     Private Sub DataGridViewSPTS_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles _
         DataGridViewSPTS.CellValidating
-        Dim cell As DataGridViewCell = DataGridViewSPTS.Rows(e.RowIndex).Cells(e.ColumnIndex)
+        ValidateCellSPTS(e.RowIndex, e.ColumnIndex)
+    End Sub
+
+    ' Under Mono CellValidating is raised only while an edit is committed, before the typed value is
+    ' stored, and not when a cell is left; CellEndEdit follows the stored value, so the rules run
+    ' again there.
+    Private Sub DataGridViewSPTS_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles _
+        DataGridViewSPTS.CellEndEdit
+        ValidateCellSPTS(e.RowIndex, e.ColumnIndex)
+    End Sub
+
+    Private Sub ValidateCellSPTS(rowIndex As Integer, columnIndex As Integer)
+        Dim cell As DataGridViewCell = DataGridViewSPTS.Rows(rowIndex).Cells(columnIndex)
         ' Cells that show empty are not validated, so a cleared cell stays empty.
         If cell.FormattedValue.Equals("") Then Exit Sub
 
@@ -384,7 +399,7 @@ Partial Public Class Form1
         With DataGridViewSPTS
             ' The checks use the cell's current Value and replace bad entries instead of setting
             ' e.Cancel, so the edit always finishes.
-            Select Case e.ColumnIndex
+            Select Case columnIndex
                 Case .Columns("Nr").Index
                     If num < 1 Or num > 999 Then cell.Value = 0
                 Case .Columns("Name").Index

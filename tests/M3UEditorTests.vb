@@ -64,14 +64,13 @@ Public Class M3UEditorTests
             Assert.False(form.ButtonFilterM3U.Checked)
             Assert.Equal(6, Column(dgv, "Name").Length)
 
-            ' CellValidating as the grid raises it when an edited cell is left.
+            ' A value typed into a cell through the grid's own edit, as it is stored.
             Dim validate = Function(columnName As String, value As Object) As Object
-                               Dim cell = dgv.Rows(0).Cells(columnName)
-                               cell.Value = value
-                               Dim args = DirectCast(Activator.CreateInstance(GetType(DataGridViewCellValidatingEventArgs),
-                                   BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, {cell.ColumnIndex, 0, cell.FormattedValue}, Nothing), DataGridViewCellValidatingEventArgs)
-                               GetType(Form1).GetMethod("DataGridViewSPTS_CellValidating", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, {dgv, args})
-                               Return cell.Value
+                               dgv.CurrentCell = dgv.Rows(0).Cells(columnName)
+                               dgv.BeginEdit(True)
+                               dgv.EditingControl.Text = value.ToString()
+                               dgv.EndEdit()
+                               Return dgv.CurrentCell.Value
                            End Function
             Assert.Equal({"25", "0", "0", New String("x"c, 40), "0", "239.1.2.3", "", "ok"},
                          {validate("ServiceType", 25), validate("ServiceType", 11), validate("ServiceType", 131), validate("Name", New String("x"c, 45)),
