@@ -29,11 +29,8 @@ Public Module HelperExtensions
         ' during this loop.
         For Each el As XElement In root.DescendantsAndSelf
             el.Name = el.Name.LocalName
-            ' Only the first attribute is examined, and it is removed only when it is a namespace
-            ' declaration.
-            If el.HasAttributes AndAlso el.FirstAttribute.IsNamespaceDeclaration Then
-                el.FirstAttribute.Remove()
-            End If
+            ' Every namespace declaration is removed, wherever it stands among the attributes.
+            el.Attributes.Where(Function(a) a.IsNamespaceDeclaration).Remove()
         Next
         Return root
     End Function
@@ -51,9 +48,7 @@ Public Module HelperExtensions
 
             For Each el As XElement In root.DescendantsAndSelf
                 el.Name = el.Name.LocalName
-                If el.HasAttributes AndAlso el.FirstAttribute.IsNamespaceDeclaration Then
-                    el.FirstAttribute.Remove()
-                End If
+                el.Attributes.Where(Function(a) a.IsNamespaceDeclaration).Remove()
             Next
         End If
     End Sub

@@ -43,6 +43,13 @@ Public Class DeviceReadTests
             Assert.Equal(ModuleCategory.Controller, container.DeviceCategory)
             Assert.Equal(ControllerModules, container.ModuleBases.Select(Function(mb) mb.DeviceName))
         Next
+
+        ' Every namespace declaration goes, also a default namespace that is not the first attribute.
+        Dim nsStatus = File("module", "status")
+        nsStatus.Add(New XAttribute(XNamespace.Xmlns + "a", "urn:a"), New XAttribute("xmlns", "urn:x"))
+        Dim nsSingle = Import(nsStatus, File("module", "settings"))
+        Assert.Equal("U149-X", Assert.Single(nsSingle.ModuleBases).DeviceName)
+        Assert.DoesNotContain("xmlns", nsSingle.RootStatus.ToString())
     End Sub
 
     <Fact>
