@@ -6,7 +6,7 @@ Imports System.Globalization
 
 Public Module HelperExtensions
     Public Const g_patternIP As String = "\b(25[0-5]|2[0-4][0-9]|[01]?[0-9][0-9]?)\.(25[0-5]|2[0-4][0-9]|[01]?[0-9][0-9]?)\.(25[0-5]|2[0-4][0-9]|[01]?[0-9][0-9]?)\.(25[0-5]|2[0-4][0-9]|[01]?[0-9][0-9]?)\b"
-    Public g_style As Globalization.NumberStyles = NumberStyles.AllowDecimalPoint Or NumberStyles.AllowThousands
+    Public g_style As Globalization.NumberStyles = NumberStyles.Number
     ''' <summary>
     ''' With the invariant culture, "." is always the decimal point and "," a group separator,
     ''' whatever the Windows locale. So "1,234.5" gives 1234.5 and a German-style "1,5" gives 15.

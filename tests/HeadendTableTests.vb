@@ -63,6 +63,11 @@ Public Class HeadendTableTests
             "1|ok|FM stereo|Bayern 3|28400|97.3|U125 FM|10.77.1.15",
             "2|error|FM mono|Radio Italia|3410|101.5|U125 FM|10.77.1.15"},
             Rows(ControllerHeadend().OutputFM))
+
+        ' A value with white space around it is still read.
+        Dim settings = File("controller", "module_settings")
+        settings.Descendants("freq").First(Function(f) f.Value = "97.30").Value = " 97.30 "
+        Assert.StartsWith("1|ok|FM stereo|Bayern 3|28400|97.3|", Rows(Headend(Import(File("controller", "module_status"), settings)).OutputFM)(0))
     End Sub
 
     <Fact>
