@@ -292,6 +292,9 @@ Module HelperFunctions
         Next
         sort.EndEdit()
         sort.RemoveFilter()
+        ' The renumbering below follows the current order, so the rows are put in Nr order first,
+        ' whatever column the grid was sorted by.
+        sort.Sort = "Nr"
         'repairs after sorting
         sort.ResetBindings(False)
         sort = Nothing
