@@ -79,7 +79,7 @@ End Class
                 Dim freq As Double
                 ' Dots are stripped as grouping separators before parsing Hz; "474.000.000"
                 ' becomes 474000000, which is 474 MHz after the division.
-                Double.TryParse(m_listElemOutputs.Elements("rf_frequency").Value.Replace(".", ""), freq)
+                Double.TryParse(m_listElemOutputs.Elements("rf_frequency").Value?.Replace(".", ""), freq)
                 freq = freq / 1000000
                 Return freq
             End Get

@@ -182,9 +182,9 @@ Module HelperFunctions
     Public Sub HandleUpDownKeysInTreeViewWithTwoLevels(tview As TreeView, e As KeyEventArgs)
         ' Lets Up/Down cross parent boundaries among second-level nodes. At the first child, Up
         ' jumps to the last child of the previous parent. At the last child, Down jumps to the
-        ' first child of the next parent. Root nodes exit early.
+        ' first child of the next parent. Root nodes, and a tree with no selected node, exit early.
         Dim item As TreeNode = tview.SelectedNode
-        Dim grandparent As TreeNode = item.Parent
+        Dim grandparent As TreeNode = item?.Parent
         If grandparent Is Nothing Then Exit Sub
         Dim grandparentIsFirst As Boolean? = grandparent?.Index = 0
         ' The first child of the first parent has nothing above it, so the default key handling

@@ -11,8 +11,8 @@ Public MustInherit Class SingleChannelBaseOutputRFNew
         m_settChan = If(settChannel, <empty/>)
         m_rootStatus = m_statChan.GetSpecifiedParent("status", 10)
         m_rootSettings = m_settChan.GetSpecifiedParent("settings", 10)
-        ' m_rootSettings may be Nothing, and then m_tsmuxes stays Nothing too.
-        m_tsmuxes = m_rootSettings?.Descendants("ts_mux").Descendants("output")
+        ' m_rootSettings may be Nothing, and then m_tsmuxes is empty.
+        m_tsmuxes = If(m_rootSettings?.Descendants("ts_mux").Descendants("output"), Enumerable.Empty(Of XElement))
     End Sub
 
 End Class

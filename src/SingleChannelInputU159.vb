@@ -73,8 +73,8 @@ Public Class SingleChannelInputU159
         Get
             Dim c As HelperEnum.Dataport
             ' Read from the parent element's num attribute, so it depends on where this receiver
-            ' sits in the settings tree.
-            [Enum].TryParse(m_settChan.Parent.@num, c)
+            ' sits in the settings tree; without a parent it is the zero value.
+            [Enum].TryParse(m_settChan.Parent?.@num, c)
             Return c
         End Get
     End Property
@@ -148,7 +148,7 @@ Public Class SingleChannelInputU159
         ' Sets could fail if inputting this class randomly.
         Try
             m_rootSettings = HelperExtensions.GetSpecifiedParent(m_settChan, "settings", 10)
-            m_tsmuxes = m_rootSettings?...<ts_mux>...<output>
+            m_tsmuxes = If(m_rootSettings?...<ts_mux>...<output>, Enumerable.Empty(Of XElement))
         Catch ex As Exception
 
         End Try

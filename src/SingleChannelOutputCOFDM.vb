@@ -101,9 +101,9 @@ Public Class SingleChannelOutputCOFDM
             Dim STATchs = m_rootStatus?.Elements("ip_rx").Elements("channel")
 
 
-            ' If either section is empty, this returns a single "n.a." entry, so callers get a
-            ' placeholder instead of an empty list.
-            If SETTchs?.Count = 0 OrElse STATchs?.Count = 0 Then
+            ' If either section is empty or absent, this returns a single "n.a." entry, so callers
+            ' get a placeholder instead of an empty list.
+            If If(SETTchs?.Count, 0) = 0 OrElse If(STATchs?.Count, 0) = 0 Then
                 Return New List(Of String) From {"n.a."}
             End If
 
@@ -136,7 +136,7 @@ Public Class SingleChannelOutputCOFDM
             Dim STATchs = m_rootStatus?.Elements("ip_rx").Elements("channel")
 
             ' Mirrors SourcesMain but returns the backup addresses from IPsB.
-            If SETTchs?.Count = 0 OrElse STATchs?.Count = 0 Then
+            If If(SETTchs?.Count, 0) = 0 OrElse If(STATchs?.Count, 0) = 0 Then
                 Return New List(Of String) From {"n.a."}
             End If
 

@@ -35,9 +35,9 @@ Public Class SingleChannelOutputPAL
     Public ReadOnly Property [Alias] As String
         Get
             Dim s As String = m_STATChan.Elements("service_name").Value
-            Dim i As Integer = s.LastIndexOf(",")
+            Dim i As Integer = If(s?.LastIndexOf(","), -1)
             ' Keeps only the text before the last comma, so "Minimax, HD" gives "Minimax". The i >
-            ' 0 test leaves a string that starts with a comma unchanged.
+            ' 0 test leaves a string that starts with a comma unchanged, and a missing name Nothing.
             If i > 0 Then
                 s = s.Substring(0, i)
             End If

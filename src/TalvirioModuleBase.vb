@@ -46,13 +46,13 @@ Public Class TalvirioModuleBase
 
 
     ''' <summary>
-    ''' For U159 the sorted channel id lists from status and settings are compared. Other types
-    ''' compare the first hwid found in each root.
+    ''' For U159 the sorted channel id lists from status and settings are compared, and a missing
+    ''' settings root gives False. Other types compare the first hwid found in each root.
     ''' </summary>
     Public ReadOnly Property IsSameModule As Boolean
         Get
             If Me.Type = ModuleType.U159 Then
-                Return OutputCheckU159Status.SequenceEqual(OutputCheckU159Settings)
+                Return OutputCheckU159Settings() IsNot Nothing AndAlso OutputCheckU159Status.SequenceEqual(OutputCheckU159Settings)
             Else
                 Dim mystatushwid = m_rootStatus?.Descendants("hwid").Value
                 Dim mysettingshwid = m_rootSettings?.Descendants("hwid").Value

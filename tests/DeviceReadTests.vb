@@ -148,6 +148,7 @@ Public Class DeviceReadTests
         Assert.True(New TalvirioModuleBase(statuses(2), settings(2)).IsSameModule)
         settings(2).Element("rf_data").Element("rf_channel_list").Elements("chan").Last().Remove()
         Assert.False(New TalvirioModuleBase(statuses(2), settings(2)).IsSameModule)
+        Assert.False(New TalvirioModuleBase(statuses(2), Nothing).IsSameModule)
     End Sub
 
     <Fact>

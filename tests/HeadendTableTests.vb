@@ -76,6 +76,11 @@ Public Class HeadendTableTests
             "1|error|Rai 1|S10|168.25|B/G|3401|512|512|650|U116 PAL|10.77.1.16",
             "2|ok|Das Erste HD|K05|175.25|B/G|10301|5101|5101|5102|U116 PAL|10.77.1.16"},
             Rows(ControllerHeadend().OutputPAL))
+
+        ' An output without a service name shows n.a. as its alias.
+        Dim status = File("controller", "module_status")
+        status.Descendants("service_name").First(Function(s) s.Value = "Rai 1, RAI").Remove()
+        Assert.StartsWith("1|error|n.a.|S10|", Rows(Headend(Import(status, File("controller", "module_settings"))).OutputPAL)(0))
     End Sub
 
     <Fact>
