@@ -23,9 +23,9 @@ Public Class SingleChannelOutputCOFDM
             'to:   Minimax (Talvirio_01)
             If String.IsNullOrEmpty(sRet) = False Then
                 ' The pattern is unanchored and its first group is lazy, so only the first two
-                ' comma parts are used: "A, B, C" gives "B (A)".
+                ' comma parts are used: "A, B, C" gives "B (A)". Text without ", " stays as it is.
                 Dim m1 As Match = Regex.Match(sRet, "(.*?), ([^,]+)")
-                sRet = $"{m1.Groups(2).Value} ({m1.Groups(1).Value})"
+                If m1.Success Then sRet = $"{m1.Groups(2).Value} ({m1.Groups(1).Value})"
             End If
 
             Return sRet

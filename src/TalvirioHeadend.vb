@@ -344,9 +344,9 @@ Public Class TalvirioHeadend
                     If Not String.IsNullOrEmpty(name_) Then
                         ' Turns "A, B" into "B (A)", e.g. "Prog, Net" becomes "Net (Prog)". The
                         ' lazy first group stops at the first ", " and the second group stops at
-                        ' the next comma, so "a, b, c" gives "b (a)".
+                        ' the next comma, so "a, b, c" gives "b (a)". A name without ", " stays.
                         Dim match = System.Text.RegularExpressions.Regex.Match(name_, "(.*?), ([^,]+)")
-                        name_ = $"{match.Groups(2).Value} ({match.Groups(1).Value})"
+                        If match.Success Then name_ = $"{match.Groups(2).Value} ({match.Groups(1).Value})"
                     End If
                     row("Name") = name_
                     row("Type") = _output.TSType

@@ -42,6 +42,11 @@ Public Class HeadendTableTests
         ah.m_modules = ah.Modules.Where(Function(m) m.SubCategory = ModuleSubCategory.EdgeDescrambler).ToList()
 
         Assert.StartsWith("1|Sky Cinema  (Talvirio_04)|SPTS", Assert.Single(Rows(ah.OutputIPStreams)))
+
+        ' A name without ", " stays as it is.
+        Dim status = File("controller", "module_status")
+        status.Descendants("source").Last().Value = "CAM 1.1: Sky Cinema (HD-TV, SID:110)"
+        Assert.StartsWith("8|Sky Cinema |SPTS", Rows(Headend(Import(status, File("controller", "module_settings"))).OutputIPStreams).Last())
     End Sub
 
     <Fact>
@@ -55,6 +60,14 @@ Public Class HeadendTableTests
             $"5|ok|DVB-C|450|256|6900|1019|1|Das Erste HD (Talvirio_01)|Das Erste HD{nl}Bayern 3|10301{nl}28400|HD-TV{nl}Radio|239.10.1.1:5000{nl}239.10.1.11:5000|239.20.1.1:5000|U158 QAM|10.77.1.14",
             "6|ok|DVB-T|474|0|0|1101|61441|ZDF HD (Talvirio_03)|ZDF HD|11110|HD-TV|n.a.|239.10.2.1:5002|U174 COFDM|10.77.1.17"},
             Rows(ControllerHeadend().OutputQAM))
+
+        ' A U159 actual output without its frequency matches no output; a COFDM alias without ", "
+        ' stays as it is.
+        Dim status = XElement.Parse(File("controller", "module_status").ToString().Replace("Talvirio_03, ZDF HD", "ZDF HD"))
+        status.Descendants("rf_frequency").Last().Remove()
+        Dim outputs = Rows(Headend(Import(status, File("controller", "module_settings"))).OutputQAM)
+        Assert.Equal("2|error|DVB-C|354|64|6875|0|0|TS Italy||||239.10.1.2:5000||U159|10.77.1.13", outputs(1))
+        Assert.StartsWith("6|ok|DVB-T|474|0|0|1101|61441|ZDF HD|ZDF HD|11110", outputs(5))
     End Sub
 
     <Fact>
