@@ -142,9 +142,8 @@ Public Class M3UObject
 	End Sub
 
 	Private Sub CalculateM3UStringsFromServices()
-		' With no services, the previous playlist text and channel XML stay unchanged, even after
-		' a grid where every row is off.
-		If m_services Is Nothing OrElse m_services.Count = 0 Then Return
+		' With no services, the playlists keep only their header and the channel XML no channel.
+		If m_services Is Nothing Then Return
 		m_satip = {m_line0}.ToList
 		m_tvip = {m_line0}.ToList
 		num = 0
