@@ -210,8 +210,8 @@ Friend Class TreeNodeCreator
                 Dim outputIptxNode = CreateNodeStreamerOutput(output)
                 outputNode.Nodes.Add(CreateNodeStreamerOutput(output))
 
-                'mark the parent red if a child is red
-                If outputIptxNode.ForeColor = Color.Red Then
+                'mark the parent red if a stream of a child is red
+                If outputIptxNode.Nodes.Cast(Of TreeNode).Any(Function(stream) stream.ForeColor = Color.Red) Then
                     outputNode.ForeColor = Color.Red
                 End If
 
@@ -417,7 +417,7 @@ Friend Class TreeNodeCreator
         If qam2.MB.ModuleStatus = HelperEnum.ModuleStatus.off Then outputNode.ForeColor = Color.Gray
 
         If qam2.Outputs IsNot Nothing AndAlso qam2.Outputs.Count > 0 Then
-            outputNode = CreateTreeNode("Output", "RF output signals [MHz]")
+            outputNode = CreateTreeNode("Output", "RF output signals [MHz]", outputNode.ForeColor)
 
             For Each rfout As SingleChannelOutputQAM In qam2.Outputs
                 Select Case rfout.Status
@@ -480,7 +480,7 @@ Friend Class TreeNodeCreator
         If cofdm.MB.ModuleStatus = HelperEnum.ModuleStatus.off Then outputNode.ForeColor = Color.Gray
 
         If cofdm.Outputs IsNot Nothing AndAlso cofdm.Outputs.Count > 0 Then
-            outputNode = CreateTreeNode("Output", "RF output signals [MHz]")
+            outputNode = CreateTreeNode("Output", "RF output signals [MHz]", outputNode.ForeColor)
 
             For Each rfout As SingleChannelOutputCOFDM In cofdm.Outputs
                 Select Case rfout.Status
