@@ -98,6 +98,7 @@ Public Class M3UObject
 			Return
 		End If
 		Dim path = ofd.FileName
+		ofd.Dispose()
 		If IO.File.Exists(path) Then
 			Dim fi As New IO.FileInfo(path)
 			' Files over 200000 bytes are rejected before reading.

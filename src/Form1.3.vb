@@ -15,6 +15,7 @@ Partial Public Class Form1
         ' dpi (1.25) gives 1, 144 dpi (1.5) gives 2, and 240 dpi (2.5) gives 2. All sizes below
         ' scale by this integer.
         DPIFactor = CInt(graphics.DpiX / 96)
+        graphics.Dispose()
 
         Dim iconSize = New Size(32 * DPIFactor, 32 * DPIFactor)
 

@@ -369,11 +369,15 @@ Module HelperFunctions
             If dialog.ShowDialog = DialogResult.OK Then
                 ' name chooses both the default file name and the format: only "tvip" writes
                 ' TvipText.
-                If name = "tvip" Then
-                    System.IO.File.WriteAllText(dialog.FileName, mObj.TvipText)
-                Else
-                    System.IO.File.WriteAllText(dialog.FileName, mObj.SatipText)
-                End If
+                Try
+                    If name = "tvip" Then
+                        System.IO.File.WriteAllText(dialog.FileName, mObj.TvipText)
+                    Else
+                        System.IO.File.WriteAllText(dialog.FileName, mObj.SatipText)
+                    End If
+                Catch ex As Exception
+                    MsgBox("Could not save in " & dialog.FileName, MsgBoxStyle.Critical)
+                End Try
             End If
         End Using
     End Sub
