@@ -52,7 +52,8 @@ Public Class TalvirioModuleBase
     Public ReadOnly Property IsSameModule As Boolean
         Get
             If Me.Type = ModuleType.U159 Then
-                Return OutputCheckU159Settings() IsNot Nothing AndAlso OutputCheckU159Status.SequenceEqual(OutputCheckU159Settings)
+                Dim settingsIds = OutputCheckU159Settings()
+                Return settingsIds IsNot Nothing AndAlso OutputCheckU159Status.SequenceEqual(settingsIds)
             Else
                 Dim mystatushwid = m_rootStatus?.Descendants("hwid").Value
                 Dim mysettingshwid = m_rootSettings?.Descendants("hwid").Value
