@@ -4,8 +4,8 @@ Public Class EdgeCOFDM
 
     Public ReadOnly Property MB As TalvirioModuleBase
 
-    Public Sub New(mb3 As TalvirioModuleBase)
-        MB = mb3
+    Public Sub New(moduleBase As TalvirioModuleBase)
+        MB = moduleBase
         ' Without a module, the empty placeholder roots make the queries find no elements instead
         ' of throwing.
         m_rootstat = If(MB?.m_rootStatus, <test/>)

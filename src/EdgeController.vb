@@ -63,10 +63,10 @@ Public Class EdgePAL
 
 
             Dim ipRxSettElements = m_rootsett?.Elements("ip_receive").Elements("ip_rx")
-            Dim ipRxStattElements = m_rootstat?.Elements("ip_rx").Elements("channel")
+            Dim ipRxStatElements = m_rootstat?.Elements("ip_rx").Elements("channel")
             ' Returns Nothing, not an empty list, when either side has no channels.
             If ipRxSettElements?.Count = 0 OrElse
-               ipRxStattElements?.Count = 0 _
+               ipRxStatElements?.Count = 0 _
             Then
                 Return Nothing
             End If
@@ -75,7 +75,7 @@ Public Class EdgePAL
             ' dropped, and a repeated num yields several entries.
             Dim selectedValues = (
                 From setEl As XElement In ipRxSettElements
-                From statEl As XElement In ipRxStattElements
+                From statEl As XElement In ipRxStatElements
                 Where setEl.@num = statEl.@num
                 Let inp = New SingleChannelInputIPRX(statEl, setEl)
                 Select inp)
@@ -90,16 +90,16 @@ Public Class EdgePAL
         Get
             Dim tvServiceSettElements = m_rootsett?.Elements("tv_service").Elements("service")
             Dim tvRfSettElements = m_rootsett?.Elements("tv_rf").Elements("rf")
-            Dim outputStattElements = m_rootstat?.Elements("output").Elements("channel")
+            Dim outputStatElements = m_rootstat?.Elements("output").Elements("channel")
             If tvRfSettElements?.Count = 0 OrElse
-               outputStattElements?.Count = 0 _
+               outputStatElements?.Count = 0 _
             Then
                 Return Nothing
             End If
 
             ' Only enabled channels are kept, in ascending frequency order.
             Dim selectedValues = (
-                From chEl As XElement In outputStattElements
+                From chEl As XElement In outputStatElements
                 From rfEl As XElement In tvRfSettElements
                 Where chEl.@num = rfEl.@num
                 Let palChannel = New SingleChannelOutputPAL(chEl, rfEl)
@@ -113,8 +113,8 @@ Public Class EdgePAL
         End Get
     End Property
 
-    Public Sub New(mb3 As TalvirioModuleBase)
-        MB = mb3
+    Public Sub New(moduleBase As TalvirioModuleBase)
+        MB = moduleBase
         ' An empty placeholder element stands in when there is no module base or root, so Inputs
         ' and Outputs return Nothing instead of failing.
         m_rootstat = If(MB?.m_rootStatus, New XElement("test"))

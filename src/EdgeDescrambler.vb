@@ -32,8 +32,8 @@ Public Class EdgeDescrambler
 		End Get
 	End Property
 
-	Public Sub New(ByVal mb3 As TalvirioModuleBase)
-		_MB = mb3
+	Public Sub New(ByVal moduleBase As TalvirioModuleBase)
+		MB = moduleBase
 		' An empty placeholder root keeps the properties from dereferencing Nothing. With it,
 		' Inputs and IpOutputs return Nothing.
 		Me.m_rootStatus = If(MB?.m_rootStatus, <test/>)

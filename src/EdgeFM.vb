@@ -12,14 +12,14 @@ Public Class EdgeFM
 
     Public ReadOnly Property Inputs As List(Of SingleChannelInputIPRX)
         Get
-            Dim inps As IEnumerable(Of XElement) =
+            Dim setEls As IEnumerable(Of XElement) =
                 m_rootsett?.Elements("ip_receive").Elements("ip_rx")
 
-            Dim sstatEls As IEnumerable(Of XElement) =
+            Dim statEls As IEnumerable(Of XElement) =
                 m_rootstat?.Elements("ip_rx").Elements("channel")
 
             ' When either side has no channels, this returns Nothing rather than an empty list.
-            If inps?.Count = 0 OrElse sstatEls?.Count = 0 Then
+            If setEls?.Count = 0 OrElse statEls?.Count = 0 Then
                 Return Nothing
             End If
 
@@ -27,8 +27,8 @@ Public Class EdgeFM
             ' Pairs by num in settings order. A repeated num yields one entry per matching pair,
             ' and a missing num matches an empty one.
             Dim qq =
-                (From setEl In inps
-                 From statEl In sstatEls
+                (From setEl In setEls
+                 From statEl In statEls
                  Where setEl.@num = statEl.@num
                  Let inp = New SingleChannelInputIPRX(statEl, setEl)
                  Select inp)?.ToList
@@ -40,20 +40,20 @@ Public Class EdgeFM
 
     Public ReadOnly Property Outputs As List(Of SingleChannelOutputFM)
         Get
-            Dim inps As IEnumerable(Of XElement) =
+            Dim setEls As IEnumerable(Of XElement) =
                 m_rootsett?.Elements("fm_service").Elements("channel")
 
-            Dim sstatEls As IEnumerable(Of XElement) =
+            Dim statEls As IEnumerable(Of XElement) =
                 m_rootstat?.Elements("output").Elements("channel")
 
-            If inps?.Count = 0 OrElse sstatEls?.Count = 0 Then
+            If setEls?.Count = 0 OrElse statEls?.Count = 0 Then
                 Return Nothing
             End If
 
 
             Dim qq =
-                (From setEl In inps
-                 From statEl In sstatEls
+                (From setEl In setEls
+                 From statEl In statEls
                  Where setEl.@num = statEl.@num
                  Let out = New SingleChannelOutputFM(statEl, setEl)
                  Select out)?.ToList
@@ -63,8 +63,8 @@ Public Class EdgeFM
         End Get
     End Property
 
-    Public Sub New(mb3 As TalvirioModuleBase)
-        Me._MB = mb3
+    Public Sub New(moduleBase As TalvirioModuleBase)
+        Me._MB = moduleBase
         ' A missing module or root becomes an empty element, so both roots are never Nothing and
         ' the properties below see empty sequences.
         m_rootstat = If(MB?.m_rootStatus, <test></test>)

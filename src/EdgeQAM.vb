@@ -41,8 +41,8 @@ Public Class EdgeQAM
             Return x
         End Get
     End Property
-    Sub New(mb3 As TalvirioModuleBase)
-        _MB = mb3
+    Sub New(moduleBase As TalvirioModuleBase)
+        _MB = moduleBase
         ' A missing module or root falls back to an empty element, so neither root is ever
         ' Nothing.
         m_rootstat = If(MB?.m_rootStatus, New XElement("test"))

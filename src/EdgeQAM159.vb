@@ -45,8 +45,8 @@ Public Class EdgeQAM159
         End Get
     End Property
 
-    Sub New(mb3 As TalvirioModuleBase)
-        _MB = mb3
+    Sub New(moduleBase As TalvirioModuleBase)
+        MB = moduleBase
         ' MB may have IsNothing().
         m_rootStatus = If(MB?.m_rootStatus, New XElement("test"))
         m_rootSettings = If(MB?.m_rootSettings, New XElement("test"))

@@ -25,8 +25,8 @@ Public Class EdgeStreamer
         End Get
     End Property
 
-    Public Sub New(mb3 As TalvirioModuleBase)
-        MB = mb3
+    Public Sub New(moduleBase As TalvirioModuleBase)
+        MB = moduleBase
     End Sub
 
 End Class

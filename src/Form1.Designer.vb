@@ -108,7 +108,7 @@ Partial Class Form1
     Me.TextBoxStartingSortIndex = New System.Windows.Forms.ToolStripTextBox()
     Me.ButtonNumberingAscending = New System.Windows.Forms.ToolStripMenuItem()
     Me.ToolStripSeparator6 = New System.Windows.Forms.ToolStripSeparator()
-    Me.ButtongMoveRadioToEnd = New System.Windows.Forms.ToolStripMenuItem()
+    Me.ButtonMoveRadioToEnd = New System.Windows.Forms.ToolStripMenuItem()
     Me.DropDownButtonDownloadM3U = New System.Windows.Forms.ToolStripDropDownButton()
     Me.ButtonSaveSATIPM3U = New System.Windows.Forms.ToolStripMenuItem()
     Me.ButtonSaveTVIPM3U = New System.Windows.Forms.ToolStripMenuItem()
@@ -932,7 +932,7 @@ Partial Class Form1
     '
     'DropDownButtonSortingM3U
     '
-    Me.DropDownButtonSortingM3U.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ButtonStartingIndex, Me.TextBoxStartingSortIndex, Me.ButtonNumberingAscending, Me.ToolStripSeparator6, Me.ButtongMoveRadioToEnd})
+    Me.DropDownButtonSortingM3U.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ButtonStartingIndex, Me.TextBoxStartingSortIndex, Me.ButtonNumberingAscending, Me.ToolStripSeparator6, Me.ButtonMoveRadioToEnd})
     Me.DropDownButtonSortingM3U.Image = My.Resources.Resources.sorting_64px
     Me.DropDownButtonSortingM3U.ImageTransparentColor = System.Drawing.Color.Magenta
     Me.DropDownButtonSortingM3U.Name = "DropDownButtonSortingM3U"
@@ -974,14 +974,14 @@ Partial Class Form1
     Me.ToolStripSeparator6.Name = "ToolStripSeparator6"
     Me.ToolStripSeparator6.Size = New System.Drawing.Size(205, 6)
     '
-    'ButtongMoveRadioToEnd
+    'ButtonMoveRadioToEnd
     '
-    Me.ButtongMoveRadioToEnd.AutoToolTip = True
-    Me.ButtongMoveRadioToEnd.Image = My.Resources.Resources.transfer_64px
-    Me.ButtongMoveRadioToEnd.Name = "ButtongMoveRadioToEnd"
-    Me.ButtongMoveRadioToEnd.Size = New System.Drawing.Size(208, 38)
-    Me.ButtongMoveRadioToEnd.Text = "Move radio to end"
-    Me.ButtongMoveRadioToEnd.ToolTipText = "Move radio to end:" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "Append all radio services on end of list." & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "After appending start sequential numbering" &
+    Me.ButtonMoveRadioToEnd.AutoToolTip = True
+    Me.ButtonMoveRadioToEnd.Image = My.Resources.Resources.transfer_64px
+    Me.ButtonMoveRadioToEnd.Name = "ButtonMoveRadioToEnd"
+    Me.ButtonMoveRadioToEnd.Size = New System.Drawing.Size(208, 38)
+    Me.ButtonMoveRadioToEnd.Text = "Move radio to end"
+    Me.ButtonMoveRadioToEnd.ToolTipText = "Move radio to end:" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "Append all radio services on end of list." & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "After appending start sequential numbering" &
     " from 1."
     '
     'DropDownButtonDownloadM3U

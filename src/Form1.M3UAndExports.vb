@@ -134,7 +134,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub MoveRadioToEndToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ButtongMoveRadioToEnd.Click
+    Private Sub MoveRadioToEndToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ButtonMoveRadioToEnd.Click
         Dim DVs As IEnumerable(Of DataGridViewRow) = DataGridViewSPTS.Rows.Cast(Of DataGridViewRow)()
         ' ServiceType 2 is radio, as the tooltip lists. Without any radio row nothing is sorted
         ' and the port selection is left as is.

@@ -64,7 +64,7 @@ Partial Public Class Form1
     Friend WithEvents TextBoxSearchM3U As ToolStripTextBox
     Friend WithEvents DropDownButtonSortingM3U As ToolStripDropDownButton
     Friend WithEvents ButtonNumberingAscending As ToolStripMenuItem
-    Friend WithEvents ButtongMoveRadioToEnd As ToolStripMenuItem
+    Friend WithEvents ButtonMoveRadioToEnd As ToolStripMenuItem
 
 
     ''' <summary>

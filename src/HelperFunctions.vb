@@ -184,12 +184,12 @@ Module HelperFunctions
         ' jumps to the last child of the previous parent. At the last child, Down jumps to the
         ' first child of the next parent. Root nodes, and a tree with no selected node, exit early.
         Dim item As TreeNode = tview.SelectedNode
-        Dim grandparent As TreeNode = item?.Parent
-        If grandparent Is Nothing Then Exit Sub
-        Dim grandparentIsFirst As Boolean? = grandparent?.Index = 0
+        Dim parent As TreeNode = item?.Parent
+        If parent Is Nothing Then Exit Sub
+        Dim parentIsFirst As Boolean? = parent?.Index = 0
         ' The first child of the first parent has nothing above it, so the default key handling
         ' applies.
-        If grandparentIsFirst AndAlso item.Index = 0 Then Exit Sub
+        If parentIsFirst AndAlso item.Index = 0 Then Exit Sub
         Dim lev As Integer = item.Level
         Dim ind As Integer = item.Index
 
@@ -201,7 +201,7 @@ Module HelperFunctions
                     tview.SelectedNode = item.Parent.PrevNode?.LastNode
                 End If
             Case Keys.Down, Keys.PageDown
-                If lev = 1 AndAlso item.NextNode Is Nothing AndAlso grandparent.NextNode IsNot Nothing Then
+                If lev = 1 AndAlso item.NextNode Is Nothing AndAlso parent.NextNode IsNot Nothing Then
                     e.Handled = True
                     tview.SelectedNode = item.Parent.NextNode?.FirstNode
                 End If

@@ -51,11 +51,11 @@ Public Class SingleChannelInputIPRX : Inherits SingleChannelStatus
     ''' </summary>
     Public ReadOnly Property IncludedServices() As List(Of IncludedService)
         Get
-            Dim iSercives As New List(Of IncludedService)
+            Dim services As New List(Of IncludedService)
             For Each element As XElement In m_statChan.Descendants("service")
-                iSercives.Add(New IncludedService(element))
+                services.Add(New IncludedService(element))
             Next
-            Return iSercives
+            Return services
         End Get
     End Property
     ''' <summary>

@@ -24,8 +24,8 @@ Public Class SingleChannelOutputCOFDM
             If String.IsNullOrEmpty(sRet) = False Then
                 ' The pattern is unanchored and its first group is lazy, so only the first two
                 ' comma parts are used: "A, B, C" gives "B (A)". Text without ", " stays as it is.
-                Dim m1 As Match = Regex.Match(sRet, "(.*?), ([^,]+)")
-                If m1.Success Then sRet = $"{m1.Groups(2).Value} ({m1.Groups(1).Value})"
+                Dim rxMatch As Match = Regex.Match(sRet, "(.*?), ([^,]+)")
+                If rxMatch.Success Then sRet = $"{rxMatch.Groups(2).Value} ({rxMatch.Groups(1).Value})"
             End If
 
             Return sRet
@@ -48,13 +48,13 @@ Public Class SingleChannelOutputCOFDM
     End Property
     Public ReadOnly Property Standard As String
         Get
-            Dim i As String = m_settChan.Elements("parameter").Elements("standard").Value
+            Dim result As String = m_settChan.Elements("parameter").Elements("standard").Value
             ' A standard of "0" falls back to the modulation text reported in status.
-            If i = "0" Then
-                i = Me.Modulation
+            If result = "0" Then
+                result = Me.Modulation
             End If
 
-            Return i
+            Return result
         End Get
     End Property
 
@@ -97,20 +97,20 @@ Public Class SingleChannelOutputCOFDM
 
     Public ReadOnly Property SourcesMain As List(Of String)
         Get
-            Dim SETTchs = m_rootSettings?.Elements("ip_receive").Elements("ip_rx")
-            Dim STATchs = m_rootStatus?.Elements("ip_rx").Elements("channel")
+            Dim setEls = m_rootSettings?.Elements("ip_receive").Elements("ip_rx")
+            Dim statEls = m_rootStatus?.Elements("ip_rx").Elements("channel")
 
 
             ' If either section is empty or absent, this returns a single "n.a." entry, so callers
             ' get a placeholder instead of an empty list.
-            If If(SETTchs?.Count, 0) = 0 OrElse If(STATchs?.Count, 0) = 0 Then
+            If If(setEls?.Count, 0) = 0 OrElse If(statEls?.Count, 0) = 0 Then
                 Return New List(Of String) From {"n.a."}
             End If
 
             ' Pairs each settings ip_rx with the status channel that has the same num attribute.
             ' This is a full cross join and is rebuilt on every property read.
-            Dim s = From setEl In SETTchs
-                    From statEl In STATchs
+            Dim s = From setEl In setEls
+                    From statEl In statEls
                     Where setEl.@num = statEl.@num
                     Let inp = New SingleChannelInputIPRX(statEl, setEl)
                     Select inp
@@ -132,16 +132,16 @@ Public Class SingleChannelOutputCOFDM
 
     Public ReadOnly Property SourcesBackup As List(Of String)
         Get
-            Dim SETTchs = m_rootSettings?.Elements("ip_receive").Elements("ip_rx")
-            Dim STATchs = m_rootStatus?.Elements("ip_rx").Elements("channel")
+            Dim setEls = m_rootSettings?.Elements("ip_receive").Elements("ip_rx")
+            Dim statEls = m_rootStatus?.Elements("ip_rx").Elements("channel")
 
             ' Mirrors SourcesMain but returns the backup addresses from IPsB.
-            If If(SETTchs?.Count, 0) = 0 OrElse If(STATchs?.Count, 0) = 0 Then
+            If If(setEls?.Count, 0) = 0 OrElse If(statEls?.Count, 0) = 0 Then
                 Return New List(Of String) From {"n.a."}
             End If
 
-            Dim s = From setEl In SETTchs
-                    From statEl In STATchs
+            Dim s = From setEl In setEls
+                    From statEl In statEls
                     Where setEl.@num = statEl.@num
                     Let inp = New SingleChannelInputIPRX(statEl, setEl)
                     Select inp

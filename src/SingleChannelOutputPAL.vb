@@ -2,7 +2,7 @@ Public Class SingleChannelOutputPAL
     Inherits SingleChannelBaseOutputRFNew
 
     Sub New(statChannel As XElement, settChannel As XElement)
-        MyBase.New(STATChannel, settChannel)
+        MyBase.New(statChannel, settChannel)
     End Sub
 
     ''' <summary>
@@ -12,14 +12,14 @@ Public Class SingleChannelOutputPAL
     Public ReadOnly Property SID As Integer
         Get
             Dim res As Integer
-            Dim s As String = m_STATChan.Elements("sid").Value
+            Dim s As String = m_statChan.Elements("sid").Value
             Integer.TryParse(s, res)
             Return res
         End Get
     End Property
     Public ReadOnly Property Channel As String
         Get
-            Return m_STATChan.Elements("channel_name").Value
+            Return m_statChan.Elements("channel_name").Value
         End Get
     End Property
     Public ReadOnly Property Frequency As Double
@@ -34,7 +34,7 @@ Public Class SingleChannelOutputPAL
     End Property
     Public ReadOnly Property [Alias] As String
         Get
-            Dim s As String = m_STATChan.Elements("service_name").Value
+            Dim s As String = m_statChan.Elements("service_name").Value
             Dim i As Integer = If(s?.LastIndexOf(","), -1)
             ' Keeps only the text before the last comma, so "Minimax, HD" gives "Minimax". The i >
             ' 0 test leaves a string that starts with a comma unchanged, and a missing name Nothing.
@@ -49,13 +49,13 @@ Public Class SingleChannelOutputPAL
     'PAL stuff
     Public ReadOnly Property Modulation As String
         Get
-            Return m_STATChan.Elements("modulation").Value
+            Return m_statChan.Elements("modulation").Value
         End Get
     End Property
     Public ReadOnly Property PCR As Integer
         Get
             Dim res As Integer
-            Dim s As String = m_STATChan.Elements("pid").Elements("pcr").Value
+            Dim s As String = m_statChan.Elements("pid").Elements("pcr").Value
             Integer.TryParse(s, res)
             Return res
         End Get
@@ -63,7 +63,7 @@ Public Class SingleChannelOutputPAL
     Public ReadOnly Property VPID As Integer
         Get
             Dim res As Integer
-            Dim s As String = m_STATChan.Elements("pid").Elements("video").Value
+            Dim s As String = m_statChan.Elements("pid").Elements("video").Value
             Integer.TryParse(s, res)
             Return res
         End Get
@@ -71,7 +71,7 @@ Public Class SingleChannelOutputPAL
     Public ReadOnly Property A1PID As Integer
         Get
             Dim res As Integer
-            Dim s As String = m_STATChan.Elements("pid").Elements("audio_a").Value
+            Dim s As String = m_statChan.Elements("pid").Elements("audio_a").Value
             Integer.TryParse(s, res)
             Return res
         End Get
@@ -79,7 +79,7 @@ Public Class SingleChannelOutputPAL
     Public ReadOnly Property A2PID As Integer
         Get
             Dim res As Integer
-            Dim s As String = m_STATChan.Elements("pid").Elements("audio_b").Value
+            Dim s As String = m_statChan.Elements("pid").Elements("audio_b").Value
             Integer.TryParse(s, res)
             Return res
         End Get
@@ -88,7 +88,7 @@ Public Class SingleChannelOutputPAL
         Get
             ' Exact, case-sensitive match. A missing rf_on element or any other value reads as
             ' disabled.
-            Return m_SETTChan.Elements("rf_on").Value = "on"
+            Return m_settChan.Elements("rf_on").Value = "on"
         End Get
     End Property
     Public ReadOnly Property Type As String

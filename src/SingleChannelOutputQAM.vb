@@ -147,11 +147,11 @@ Public Class SingleChannelOutputQAM
     Private Function GetSources(Optional ByVal usedmain As Boolean = True) As List(Of String)
         Try
             Dim setChannels = Me.m_rootSettings?.Elements("ip_receive").Elements("ip_rx")
-            Dim singleNumbers = Me.m_rootStatus?.Elements("ip_rx").Elements("channel")
+            Dim statChannels = Me.m_rootStatus?.Elements("ip_rx").Elements("channel")
             ' An empty settings or status list gives the same "n.a." result as a failed
             ' lookup.
-            If setChannels?.Count = 0 OrElse singleNumbers?.Count = 0 Then Return New List(Of String) From {"n.a."}
-            Dim inputs = From setEl In setChannels, statEl In singleNumbers
+            If setChannels?.Count = 0 OrElse statChannels?.Count = 0 Then Return New List(Of String) From {"n.a."}
+            Dim inputs = From setEl In setChannels, statEl In statChannels
                          Where setEl.@num = statEl.@num
                          Let inp = New SingleChannelInputIPRX(statEl, setEl)
                          Select inp

@@ -63,14 +63,14 @@ Public Class SingleChannelOutputQAM159
         Get
             Dim outputs As IEnumerable(Of XElement) = m_rootStatus?.Elements("actual_output_overview").Elements("outputs").Elements("list")
             If outputs IsNot Nothing Then
-                For Each prudukt In outputs
+                For Each output In outputs
                     Dim freq As Double = 0.0
-                    Double.TryParse(prudukt.Elements("rf_frequency").Value, freq)
+                    Double.TryParse(output.Elements("rf_frequency").Value, freq)
                     freq /= 1000000
                     ' Exact Double equality after both sides are scaled to MHz. The first
                     ' matching output wins.
                     If freq = Frequency Then
-                        Return prudukt.Elements("services").Elements("list").Select(Function(el) New SingleOutputService(el))
+                        Return output.Elements("services").Elements("list").Select(Function(el) New SingleOutputService(el))
                     End If
                 Next
             End If

@@ -8,8 +8,8 @@ Public MustInherit Class SingleChannelStatus
                 Case "ok", "on", "locked"
                     ' An ok, on or locked status becomes error when ts_lock is present with any
                     ' text other than "true". A missing or empty ts_lock leaves it ok.
-                    Dim _ts_lock = m_statChan?.Elements("ts_lock").Value
-                    If Not [String].IsNullOrEmpty(_ts_lock) AndAlso _ts_lock <> "true" Then
+                    Dim tsLock = m_statChan?.Elements("ts_lock").Value
+                    If Not [String].IsNullOrEmpty(tsLock) AndAlso tsLock <> "true" Then
                         ret = StateOffErrorOk.error
                     Else
                         ret = StateOffErrorOk.ok

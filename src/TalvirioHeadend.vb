@@ -6,7 +6,7 @@ Imports System.Text
 ''' </summary>
 Public Class TalvirioHeadend
     Public Event DeviceAdded()
-    Private Event SingleModuleAdded(amb As TalvirioModuleBase)
+    Private Event SingleModuleAdded(moduleBase As TalvirioModuleBase)
     Public Event ControllerAdded()
     Public Event NonControllerAdded()
 
@@ -14,7 +14,7 @@ Public Class TalvirioHeadend
     ''' Assigning a new container to this WithEvents field moves the Handles bindings below to it,
     ''' so only the latest load raises the load events.
     ''' </summary>
-    Private WithEvents XC4 As XmlContainer
+    Private WithEvents DeviceXmls As XmlContainer
     ''' <summary>
     ''' Same list as Modules; stays Nothing until the first module is added.
     ''' </summary>
@@ -89,20 +89,20 @@ Public Class TalvirioHeadend
     End Property
     Public Sub ReadDevice(ip As String)
         ControllerLoaded = False
-        XC4 = New XmlContainer
-        XC4.LoadXmls(ip)
+        DeviceXmls = New XmlContainer
+        DeviceXmls.LoadXmls(ip)
     End Sub
     Public Sub LoadDevice()
-        XC4 = New XmlContainer()
-        XC4.LoadXmls()
+        DeviceXmls = New XmlContainer()
+        DeviceXmls.LoadXmls()
     End Sub
-    Private Sub Controller_Added() Handles XC4.ControllerXmlsLoaded
-        If XC4.Failed Then
+    Private Sub Controller_Added() Handles DeviceXmls.ControllerXmlsLoaded
+        If DeviceXmls.Failed Then
             MsgBox("Failed processing XML files", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
             Return
         End If
         ' Only Nothing stops here; an empty list still installs the controller, with no modules.
-        If XC4.ModuleBases Is Nothing Then
+        If DeviceXmls.ModuleBases Is Nothing Then
             MsgBox("TALVIRIO Controller U100-C loaded, but no devices included!", MsgBoxStyle.Information + MsgBoxStyle.OkOnly)
             Return
         End If
@@ -130,8 +130,8 @@ Public Class TalvirioHeadend
         End If
         ' Built only after the user confirmed, so Cancel leaves both the module list and the
         ' previous controller untouched.
-        m_ctrl = New EdgeController(XC4.RootModulesSettings, XC4.RootModulesStatus, XC4.RootStatus)
-        For Each mb As TalvirioModuleBase In XC4.ModuleBases
+        m_ctrl = New EdgeController(DeviceXmls.RootModulesSettings, DeviceXmls.RootModulesStatus, DeviceXmls.RootStatus)
+        For Each mb As TalvirioModuleBase In DeviceXmls.ModuleBases
             RaiseEvent SingleModuleAdded(mb)
         Next
         RaiseEvent DeviceAdded()
@@ -140,23 +140,23 @@ Public Class TalvirioHeadend
         ControllerLoaded = True
         MsgBox("TALVIRIO Controller U100-C loaded", MsgBoxStyle.Information + MsgBoxStyle.OkOnly)
     End Sub
-    Private Sub NonController_Added() Handles XC4.NonControllerXmlsLoaded
-        If XC4.Failed Then
+    Private Sub NonController_Added() Handles DeviceXmls.NonControllerXmlsLoaded
+        If DeviceXmls.Failed Then
             MsgBox("Failed processing XML files", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
             Return
         End If
-        If XC4.ModuleBases Is Nothing OrElse XC4.ModuleBases.Count = 0 Then
+        If DeviceXmls.ModuleBases Is Nothing OrElse DeviceXmls.ModuleBases.Count = 0 Then
             MsgBox("Nothing loaded", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
             Return
         End If
         Dim sb As StringBuilder = New StringBuilder()
-        For Each mb As TalvirioModuleBase In XC4.ModuleBases
+        For Each mb As TalvirioModuleBase In DeviceXmls.ModuleBases
             RaiseEvent SingleModuleAdded(mb)
         Next
         ' The name comes from the first module base of this load.
-        Dim devname = $"TALVIRIO {XC4.ModuleBases(0).DisplayName} loaded"
+        Dim devname = $"TALVIRIO {DeviceXmls.ModuleBases(0).DisplayName} loaded"
         Status = devname
-        Dim h = XC4.ModuleBases
+        Dim h = DeviceXmls.ModuleBases
         If m_modules?.Count > 1 Then
             sb.Append("Headend already include some devices.")
             sb.Append(vbCrLf)
@@ -164,9 +164,9 @@ Public Class TalvirioHeadend
             sb.Append(vbCrLf)
             sb.Append(vbCrLf)
             sb.Append("Yet continue?")
-            Dim dr = MessageBox.Show(sb.ToString(), $"Add {XC4.ModuleBases(0).DisplayName}", MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
+            Dim dr = MessageBox.Show(sb.ToString(), $"Add {DeviceXmls.ModuleBases(0).DisplayName}", MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
             If dr <> DialogResult.OK Then
-                m_modules.RemoveRange(m_modules.Count - XC4.ModuleBases.Count, XC4.ModuleBases.Count)
+                m_modules.RemoveRange(m_modules.Count - DeviceXmls.ModuleBases.Count, DeviceXmls.ModuleBases.Count)
                 Return
             End If
         End If
@@ -181,9 +181,9 @@ Public Class TalvirioHeadend
     ''' Every module base, from either load path, enters m_modules through this handler; the list is
     ''' created on the first one.
     ''' </summary>
-    Private Sub SingleModuleAdded_Added(mb3 As TalvirioModuleBase) Handles Me.SingleModuleAdded
+    Private Sub SingleModuleAdded_Added(moduleBase As TalvirioModuleBase) Handles Me.SingleModuleAdded
         If m_modules Is Nothing Then m_modules = New List(Of TalvirioModule)
-        Dim am = New TalvirioModule(mb3)
+        Dim am = New TalvirioModule(moduleBase)
         m_modules.Add(am)
     End Sub
     ''' <summary>
@@ -331,8 +331,8 @@ Public Class TalvirioHeadend
             Return t
         End If
         For Each m In queryIPRX
-            Dim ___displayname = m.DisplayName
-            Dim __ip = m.ManagementIP
+            Dim displayname = m.DisplayName
+            Dim ip = m.ManagementIP
             ' A descrambler with no output list adds no rows.
             m.Descrambler.IpOutputs?.ForEach(
                 Sub(output)
@@ -340,15 +340,15 @@ Public Class TalvirioHeadend
                     Dim row = t.NewRow()
                     Dim _output = output
                     row("Nr") = numOutputIPTXOverall
-                    Dim name_ = _output.Name
-                    If Not String.IsNullOrEmpty(name_) Then
+                    Dim name = _output.Name
+                    If Not String.IsNullOrEmpty(name) Then
                         ' Turns "A, B" into "B (A)", e.g. "Prog, Net" becomes "Net (Prog)". The
                         ' lazy first group stops at the first ", " and the second group stops at
                         ' the next comma, so "a, b, c" gives "b (a)". A name without ", " stays.
-                        Dim match = System.Text.RegularExpressions.Regex.Match(name_, "(.*?), ([^,]+)")
-                        If match.Success Then name_ = $"{match.Groups(2).Value} ({match.Groups(1).Value})"
+                        Dim match = System.Text.RegularExpressions.Regex.Match(name, "(.*?), ([^,]+)")
+                        If match.Success Then name = $"{match.Groups(2).Value} ({match.Groups(1).Value})"
                     End If
-                    row("Name") = name_
+                    row("Name") = name
                     row("Type") = _output.TSType
                     row("Protocol") = _output.Protocol.ToString()
                     row("IP A") = _output.IpA
@@ -359,8 +359,8 @@ Public Class TalvirioHeadend
                     row("Status B") = _output.StatusB.ToString()
                     row("TSID") = _output.TSID
                     row("ONID") = _output.ONID
-                    row("Device") = ___displayname
-                    row("Device IP") = __ip
+                    row("Device") = displayname
+                    row("Device IP") = ip
                     _output = Nothing
                     t.Rows.Add(row)
                 End Sub)
@@ -612,14 +612,14 @@ Public Class TalvirioHeadend
                     ' Each source appears as its ToString text, one per line.
                     Dim mainIPRX = String.Join(vbCrLf, (From m2 In output.SourcesMain Select m2))
                     Dim backupIPRX = String.Join(vbCrLf, (From m2 In output.SourcesBackup Select m2))
-                    Dim numserv = New List(Of String)()
-                    Dim severnr = New List(Of String)()
-                    Dim y = New List(Of String)()
+                    Dim services = New List(Of String)()
+                    Dim sid = New List(Of String)()
+                    Dim stype = New List(Of String)()
                     output.Services?.ForEach(
                         Sub(service)
-                            numserv.Add(service.Name)
-                            severnr.Add(service.SID.ToString())
-                            y.Add(service.SType)
+                            services.Add(service.Name)
+                            sid.Add(service.SID.ToString())
+                            stype.Add(service.SType)
                         End Sub)
 
                     row("Nr") = nr
@@ -631,9 +631,9 @@ Public Class TalvirioHeadend
                     row("SR") = sr
                     row("TSID") = tsid
                     row("ONID") = onid
-                    row("Services") = String.Join(vbCrLf, numserv)
-                    row("SID") = String.Join(vbCrLf, severnr)
-                    row("SType") = String.Join(vbCrLf, y)
+                    row("Services") = String.Join(vbCrLf, services)
+                    row("SID") = String.Join(vbCrLf, sid)
+                    row("SType") = String.Join(vbCrLf, stype)
                     row("Used IP-RX Main") = mainIPRX
                     row("Used IP-RX Backup") = backupIPRX
                     row("Device") = displayname
@@ -720,14 +720,14 @@ Public Class TalvirioHeadend
             Return t
         End If
 
-        Dim queryPALTX = From m In Modules Where m.SubCategory = HelperEnum.ModuleSubCategory.EdgeFM Select m
-        Dim queryPALMatchingTX = From m In queryPALTX Where Not m.FM?.Outputs Is Nothing AndAlso m.FM.Outputs.Count > 0 Select m
-        If queryPALMatchingTX.Count = 0 Then
+        Dim queryFMTX = From m In Modules Where m.SubCategory = HelperEnum.ModuleSubCategory.EdgeFM Select m
+        Dim queryFMMatchingTX = From m In queryFMTX Where Not m.FM?.Outputs Is Nothing AndAlso m.FM.Outputs.Count > 0 Select m
+        If queryFMMatchingTX.Count = 0 Then
             Return t
         End If
         ' Starts at 0 as an unassigned Integer.
         Dim num As Integer
-        For Each m In queryPALMatchingTX
+        For Each m In queryFMMatchingTX
             Dim displayname = m.DisplayName
             Dim ip = m.ManagementIP
             For Each output As SingleChannelOutputFM In m.FM.Outputs.Where(Function(op) op.Enabled)
@@ -831,12 +831,12 @@ Public Class TalvirioHeadend
                         ' lines never carry the empty TSID and ONID the ?. above could produce.
                         If output.ActualOutput?.IncludedServices Is Nothing Then Continue For
                         For Each actserv As ActualOutputService In output.ActualOutput.IncludedServices
-                            Dim servicleine = ""
+                            Dim serviceLine = ""
                             ' Semicolons in names become "-" so a name cannot add a field; commas
                             ' become "." here and for COFDM, but not for U154/U158.
-                            servicleine = $"{incrementingLineNumber};{actserv.Name?.Replace(";", "-").Replace(",", ".")};{actserv.SID};{actserv.SType};{If(actserv.IsRunning, "running", "not running")}"
+                            serviceLine = $"{incrementingLineNumber};{actserv.Name?.Replace(";", "-").Replace(",", ".")};{actserv.SID};{actserv.SType};{If(actserv.IsRunning, "running", "not running")}"
                             incrementingLineNumber += 1
-                            Datensaetze.Add(servicleine & ";" & ausgabe)
+                            Datensaetze.Add(serviceLine & ";" & ausgabe)
                         Next
                     Next
                 Case HelperEnum.ModuleType.U158, HelperEnum.ModuleType.U154

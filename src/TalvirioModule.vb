@@ -57,41 +57,41 @@ Public Class TalvirioModule
     End Property
 
     ''' <summary>
-    ''' Only mb3's two roots go to the base class. The typed view receives mb3 itself.
+    ''' Only moduleBase's two roots go to the base class. The typed view receives moduleBase itself.
     ''' </summary>
-    Public Sub New(mb3 As TalvirioModuleBase)
-        MyBase.New(mb3.m_rootStatus, mb3.m_rootSettings)
+    Public Sub New(moduleBase As TalvirioModuleBase)
+        MyBase.New(moduleBase.m_rootStatus, moduleBase.m_rootSettings)
 
-        Select Case mb3.Type
+        Select Case moduleBase.Type
             Case ModuleType.U144,
 				 ModuleType.U148, ModuleType.U149,
 				 ModuleType.U164, ModuleType.U168
-                _EdgeStreamer = New EdgeStreamer(mb3)
+                _EdgeStreamer = New EdgeStreamer(moduleBase)
                 _IsImplemented = True
             ' U159 gets its own view class, although SubCategory files it under EdgeQAM together
             ' with U154 and U158.
             Case ModuleType.U159
-                _QAM159 = New EdgeQAM159(mb3)
+                _QAM159 = New EdgeQAM159(moduleBase)
                 _IsImplemented = True
 
             Case ModuleType.U154, ModuleType.U158
-                _QAM = New EdgeQAM(mb3)
+                _QAM = New EdgeQAM(moduleBase)
                 _IsImplemented = True
             Case ModuleType.U124, ModuleType.U125
-                _FM = New EdgeFM(mb3)
+                _FM = New EdgeFM(moduleBase)
                 _IsImplemented = True
 
             'PAL
             Case ModuleType.U115, ModuleType.U116, ModuleType.U118, ModuleType.U208
-                _PAL = New EdgePAL(mb3)
+                _PAL = New EdgePAL(moduleBase)
                 _IsImplemented = True
 
 
             Case ModuleType.U174
-                _COFDM = New EdgeCOFDM(mb3)
+                _COFDM = New EdgeCOFDM(moduleBase)
                 _IsImplemented = True
             Case ModuleType.U194
-                _Descrambler = New EdgeDescrambler(mb3)
+                _Descrambler = New EdgeDescrambler(moduleBase)
                 _IsImplemented = True
 
             ' Every type not listed here leaves all views Nothing, so callers must check

@@ -97,10 +97,10 @@ Friend Class TreeNodeCreator
         Return outputNode
     End Function
 
-    Protected Friend Function CreateNodeFM(ByVal u125 As EdgeFM) As TreeNode
-        Dim mbNode As TreeNode = CreateNodeModuleBase(u125.MB)
+    Protected Friend Function CreateNodeFM(ByVal fm As EdgeFM) As TreeNode
+        Dim mbNode As TreeNode = CreateNodeModuleBase(fm.MB)
 
-        Select Case u125.MB.ModuleStatus
+        Select Case fm.MB.ModuleStatus
             Case HelperEnum.ModuleStatus.error
                 mbNode.ForeColor = Color.Red
 
@@ -112,8 +112,8 @@ Friend Class TreeNodeCreator
         End Select
 
         Dim inputNode As TreeNode = CreateTreeNode("Input", "IPRX")
-        If u125.Inputs IsNot Nothing AndAlso u125.Inputs.Where(Function(iprx) iprx.Enabled).Count > 0 Then
-            For Each iprx As SingleChannelInputIPRX In u125.Inputs
+        If fm.Inputs IsNot Nothing AndAlso fm.Inputs.Where(Function(iprx) iprx.Enabled).Count > 0 Then
+            For Each iprx As SingleChannelInputIPRX In fm.Inputs
                 If iprx.Enabled Then inputNode.Nodes.Add(CreateTreeNodeInputSingleIPRX(iprx))
             Next
         Else
@@ -122,10 +122,10 @@ Friend Class TreeNodeCreator
         mbNode.Nodes.Add(inputNode)
 
         Dim outputNode As TreeNode = CreateTreeNode("Output", "Outgoing FM signals [MHz]")
-        If u125.MB.ModuleStatus = HelperEnum.ModuleStatus.off Then outputNode.ForeColor = Color.Gray
+        If fm.MB.ModuleStatus = HelperEnum.ModuleStatus.off Then outputNode.ForeColor = Color.Gray
 
-        If u125.Outputs?.Where(Function(rf) rf.Enabled).Count > 0 Then
-            For Each fmout As SingleChannelOutputFM In u125.Outputs
+        If fm.Outputs?.Where(Function(rf) rf.Enabled).Count > 0 Then
+            For Each fmout As SingleChannelOutputFM In fm.Outputs
                 outputNode.Nodes.Add(CreateNodeFMOutput(fmout))
             Next
         End If
@@ -157,10 +157,10 @@ Friend Class TreeNodeCreator
         Return outputNode
     End Function
 
-    Protected Friend Function CreateNodeStreamer(ByVal str As EdgeStreamer) As TreeNode
-        Dim mbNode As TreeNode = CreateNodeModuleBase(str.MB)
+    Protected Friend Function CreateNodeStreamer(ByVal streamer As EdgeStreamer) As TreeNode
+        Dim mbNode As TreeNode = CreateNodeModuleBase(streamer.MB)
 
-        Select Case str.MB.ModuleStatus
+        Select Case streamer.MB.ModuleStatus
             Case HelperEnum.ModuleStatus.error
                 mbNode.ForeColor = Color.Red
 
@@ -172,19 +172,19 @@ Friend Class TreeNodeCreator
         End Select
 
         Dim strInputDVBText As String = ""
-        Select Case str.MB.Type
+        Select Case streamer.MB.Type
             ' Only these module types get an input label. Any other type leaves the tooltip of the
             ' Input node empty.
-            Case HelperEnum.ModuleType.u186, HelperEnum.ModuleType.u126, HelperEnum.ModuleType.u127
+            Case HelperEnum.ModuleType.U186, HelperEnum.ModuleType.U126, HelperEnum.ModuleType.U127
                 strInputDVBText = "DVB-S/S2"
 
-            Case HelperEnum.ModuleType.u154, HelperEnum.ModuleType.u158
+            Case HelperEnum.ModuleType.U154, HelperEnum.ModuleType.U158
                 strInputDVBText = "DVB-C/T/T2"
         End Select
 
         Dim inputNode As TreeNode = CreateTreeNode("Input", strInputDVBText)
-        If str.DVBInputs IsNot Nothing AndAlso str.DVBInputs.Where(Function(inputDVB) inputDVB.Enabled).Count > 0 Then
-            For Each iprx As SingleChannelInputDVB In str.DVBInputs
+        If streamer.DVBInputs IsNot Nothing AndAlso streamer.DVBInputs.Where(Function(inputDVB) inputDVB.Enabled).Count > 0 Then
+            For Each iprx As SingleChannelInputDVB In streamer.DVBInputs
                 If iprx.Enabled Then
 
                     Dim iprxNode = CreateNodeStreamerInput(iprx)
@@ -204,8 +204,8 @@ Friend Class TreeNodeCreator
         Dim outputNode As TreeNode = CreateTreeNode("Output", "IP streams")
         ' Or evaluates both flags. An output counts as active when either of its streams is
         ' enabled.
-        If str.IpOutputs IsNot Nothing AndAlso str.IpOutputs.Where(Function(out) out.AEnabled Or out.BEnabled).Count > 0 Then
-            For Each output As SingleChannelOutputIPTX In str.IpOutputs
+        If streamer.IpOutputs IsNot Nothing AndAlso streamer.IpOutputs.Where(Function(out) out.AEnabled Or out.BEnabled).Count > 0 Then
+            For Each output As SingleChannelOutputIPTX In streamer.IpOutputs
 
                 Dim outputIptxNode = CreateNodeStreamerOutput(output)
                 outputNode.Nodes.Add(CreateNodeStreamerOutput(output))

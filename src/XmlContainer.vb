@@ -247,19 +247,19 @@ Public Class XmlContainer
                 ' Only module status elements inside module_status have a parent carrying mainip.
                 ' For a single device's root, Parent is Nothing and ip stays empty.
                 Dim ip = stat.Parent?.@mainip
-                Dim astromodule = New TalvirioModuleBase(stat, sett)
-                MsgBox($"Failed adding {astromodule.DeviceName} ({ip}) - <status.xml> empty!", vbExclamation)
+                Dim failedModule = New TalvirioModuleBase(stat, sett)
+                MsgBox($"Failed adding {failedModule.DeviceName} ({ip}) - <status.xml> empty!", vbExclamation)
             Else
                 ' ModuleBases stays Nothing until the first module is added.
                 If m_mbases Is Nothing Then
                     m_mbases = New List(Of TalvirioModuleBase)
                 End If
-                Dim t = New TalvirioModuleBase(stat, sett)
+                Dim mbase = New TalvirioModuleBase(stat, sett)
                 ' Pairs that fail IsSameModule are reported and left out of the list.
-                If t.IsSameModule Then
-                    m_mbases.Add(t)
+                If mbase.IsSameModule Then
+                    m_mbases.Add(mbase)
                 Else
-                    MsgBox($"Failed adding {t.DisplayName} - XMLs not from same module!", vbExclamation)
+                    MsgBox($"Failed adding {mbase.DisplayName} - XMLs not from same module!", vbExclamation)
                 End If
             End If
         End If

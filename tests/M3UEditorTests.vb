@@ -90,7 +90,7 @@ Public Class M3UEditorTests
         Using form = LoadedForm()
             ' The grid sorted by another column: the others keep their Nr order.
             form.DataGridViewSPTS.Sort(form.DataGridViewSPTS.Columns("Name"), ComponentModel.ListSortDirection.Descending)
-            form.ButtongMoveRadioToEnd.PerformClick()
+            form.ButtonMoveRadioToEnd.PerformClick()
             Assert.Equal({"1", "2", "3", "4", "5", "6"}, Column(form.DataGridViewSPTS, "Nr"))
             Assert.Equal({"Das Erste HD ", "Rai 1 ", "tagesschau24 ", "unassigned", "ZDF HD ", "Bayern 3 "}, Column(form.DataGridViewSPTS, "Name"))
         End Using
