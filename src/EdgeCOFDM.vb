@@ -22,8 +22,7 @@ Public Class EdgeCOFDM
             ' partner is dropped, and a repeated num yields one channel per pair.
             Dim channels = From setEl In setEls, statEl In statEls
                            Where setEl.@num = statEl.@num
-                           Let inp = New SingleChannelInputIPRX(statEl, setEl)
-                           Select inp
+                           Select New SingleChannelInputIPRX(statEl, setEl)
             Return channels?.ToList
         End Get
     End Property
@@ -38,12 +37,7 @@ Public Class EdgeCOFDM
                            Order By rfout.Frequency Ascending
                            Select rfout
             ' A query result is never Nothing, so an empty list is returned when no outputs match.
-            Select Case channels Is Nothing
-                Case True
-                    Return Nothing
-                Case Else
-                    Return channels.ToList
-            End Select
+            Return channels.ToList
         End Get
     End Property
 

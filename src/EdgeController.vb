@@ -1,5 +1,3 @@
-Imports System.Net.NetworkInformation
-Imports System.Runtime.CompilerServices
 Imports System.Windows.Forms
 Imports System.Xml.Linq
 
@@ -37,12 +35,10 @@ Public Class EdgeController
                 If el.HasElements = False AndAlso el.Value.Trim = "settings not available" Then
                     Me.ManagementIP = el.@mainip
 
-                    Dim sBase As String = el.@base
                     ' A missing or non-numeric attribute leaves Base at zero.
-                    Integer.TryParse(sBase, Me.Base)
+                    Integer.TryParse(el.@base, Me.Base)
 
-                    Dim sSlot As String = el.@slot
-                    Integer.TryParse(sSlot, Me.Slot)
+                    Integer.TryParse(el.@slot, Me.Slot)
 
                 End If
             Next
@@ -77,12 +73,9 @@ Public Class EdgePAL
                 From setEl As XElement In ipRxSettElements
                 From statEl As XElement In ipRxStatElements
                 Where setEl.@num = statEl.@num
-                Let inp = New SingleChannelInputIPRX(statEl, setEl)
-                Select inp)
+                Select New SingleChannelInputIPRX(statEl, setEl))
 
-            Dim list As List(Of SingleChannelInputIPRX) = selectedValues?.ToList
-
-            Return list
+            Return selectedValues?.ToList
         End Get
     End Property
 
@@ -107,9 +100,7 @@ Public Class EdgePAL
                 Order By palChannel.Frequency
                 Select palChannel)
 
-            Dim list As List(Of SingleChannelOutputPAL) = selectedValues?.ToList
-
-            Return list
+            Return selectedValues?.ToList
         End Get
     End Property
 

@@ -14,8 +14,7 @@ Public Class EdgeDescrambler
 			' per pair.
 			Return inpEls.SelectMany(Function(setEl As XElement) statChEls, Function(setEl As XElement, statEl As XElement) New With {.setEl = setEl, .statEl = statEl}).
 				Where(Function(c) c.setEl.@num = c.statEl.@num).
-				Select(Function(c) New With {.c = c, .inp = New SingleChannelInputIPRX(c.statEl, c.setEl)}).
-				Select(Function(c) c.inp)?.ToList
+				Select(Function(c) New SingleChannelInputIPRX(c.statEl, c.setEl))?.ToList
 		End Get
 	End Property
 
@@ -27,8 +26,7 @@ Public Class EdgeDescrambler
 			' depth.
 			Return chEls.SelectMany(Function(ch As XElement) m_rootSettings?.Descendants("ip_tx"), Function(ch As XElement, iptx As XElement) New With {.ch = ch, .iptx = iptx}).
 				Where(Function(c) c.ch.@num = c.iptx.@num).
-				Select(Function(c) New With {.c = c, .ipout = New SingleChannelOutputIPTX(c.ch, c.iptx, MB.DeviceName, MB.ManagementIP)}).
-				Select(Function(c) c.ipout).ToList
+				Select(Function(c) New SingleChannelOutputIPTX(c.ch, c.iptx, MB.DeviceName, MB.ManagementIP)).ToList
 		End Get
 	End Property
 
@@ -58,9 +56,6 @@ Public Class M3UObject
 	Private m_tvipServices As List(Of M3UService)
 
 	Private m_services As List(Of M3UService)
-#Disable Warning BC42105 ' Function doesn't return a value on all code paths
-#Disable Warning BC42105
-#Disable Warning BC42105
 	Private m_philipsXml As XDocument
 	Private num As Integer
 
@@ -185,36 +180,34 @@ Public Class M3UObject
 		For Each r As DataGridViewRow In dgv.Rows
 			' The last row is treated as the grid's new-row placeholder and skipped.
 			If r.Index = dgv.Rows.Count - 1 Then Exit For
-			With r.Cells
-				Dim nr = r.Cells("Nr").Value.ToString
-				' A comma in the name would clash with the comma after the EXTINF duration.
-				Dim sname = r.Cells("Name").Value.ToString.Replace(",", ".")
-				Dim proto = r.Cells("Protocol").Value.ToString
-				Dim sip = r.Cells($"IP {cInd}").Value.ToString
-				Dim sport = r.Cells($"Port {cInd}").Value.ToString
-				Dim sstat = r.Cells($"Status {cInd}").Value.ToString
-				If sstat <> "off" AndAlso sstat <> "error" Then
-					Dim sstype = r.Cells("ServiceType").Value.ToString
-					Dim sonid = r.Cells("ONID").Value.ToString
-					Dim stsid = r.Cells("TSID").Value.ToString
-					Dim ssid = r.Cells("SID").Value.ToString
-					Dim _serv = New M3UService
-					' A failed parse leaves 0 in the field.
-					Integer.TryParse(nr, _serv.Number)
-					_serv.Alias = sname
-					_serv.Protocol = proto
-					_serv.IPAddress = sip
-					Integer.TryParse(sport, _serv.Port)
-					Integer.TryParse(sstype, _serv.SType)
-					Integer.TryParse(sonid, _serv.ONID)
-					Integer.TryParse(stsid, _serv.TSID)
-					Integer.TryParse(ssid, _serv.SID)
-					' Every grid row is marked SATIP, so every row reaches both playlists.
-					_serv.IsSatip = True
-					m_services.Add(_serv)
-				End If
+			Dim nr = r.Cells("Nr").Value.ToString
+			' A comma in the name would clash with the comma after the EXTINF duration.
+			Dim sname = r.Cells("Name").Value.ToString.Replace(",", ".")
+			Dim proto = r.Cells("Protocol").Value.ToString
+			Dim sip = r.Cells($"IP {cInd}").Value.ToString
+			Dim sport = r.Cells($"Port {cInd}").Value.ToString
+			Dim sstat = r.Cells($"Status {cInd}").Value.ToString
+			If sstat <> "off" AndAlso sstat <> "error" Then
+				Dim sstype = r.Cells("ServiceType").Value.ToString
+				Dim sonid = r.Cells("ONID").Value.ToString
+				Dim stsid = r.Cells("TSID").Value.ToString
+				Dim ssid = r.Cells("SID").Value.ToString
+				Dim service = New M3UService
+				' A failed parse leaves 0 in the field.
+				Integer.TryParse(nr, service.Number)
+				service.Alias = sname
+				service.Protocol = proto
+				service.IPAddress = sip
+				Integer.TryParse(sport, service.Port)
+				Integer.TryParse(sstype, service.SType)
+				Integer.TryParse(sonid, service.ONID)
+				Integer.TryParse(stsid, service.TSID)
+				Integer.TryParse(ssid, service.SID)
+				' Every grid row is marked SATIP, so every row reaches both playlists.
+				service.IsSatip = True
+				m_services.Add(service)
+			End If
 
-			End With
 		Next
 
 		CalculateM3UStringsFromServices()
@@ -223,34 +216,34 @@ Public Class M3UObject
 	End Sub
 
 	Public Function ToTable() As DataTable
-		Dim _dt = HelperFunctions.CreateEmptyTableSPTS()
-		If m_services Is Nothing OrElse m_services.Count < 1 Then Return _dt
+		Dim dt = HelperFunctions.CreateEmptyTableSPTS()
+		If m_services Is Nothing OrElse m_services.Count < 1 Then Return dt
 		For Each serv In m_services
-			Dim _r = _dt.NewRow
+			Dim row = dt.NewRow
 			With serv
-				_r("Nr") = .Number
-				_r("Name") = .Alias
-				_r("Protocol") = .Protocol.ToString
-				_r("IP A") = .IPAddress
-				_r("Port A") = .Port
+				row("Nr") = .Number
+				row("Name") = .Alias
+				row("Protocol") = .Protocol.ToString
+				row("IP A") = .IPAddress
+				row("Port A") = .Port
 				' Status A is set to ok so that ProcessDataGridView keeps these rows when the
 				' table comes back from the grid.
-				_r("Status A") = "ok"
-				_r("IP B") = "0.0.0.0"
-				_r("Port B") = 0
-				_r("Status B") = "off"
-				_r("TSID") = .TSID
-				_r("ONID") = .ONID
-				_r("SID") = .SID
-				_r("ServiceType") = .SType
-				_r("Device") = "n.a"
-				_r("Device IP") = "n.a"
+				row("Status A") = "ok"
+				row("IP B") = "0.0.0.0"
+				row("Port B") = 0
+				row("Status B") = "off"
+				row("TSID") = .TSID
+				row("ONID") = .ONID
+				row("SID") = .SID
+				row("ServiceType") = .SType
+				row("Device") = "n.a"
+				row("Device IP") = "n.a"
 			End With
-			_dt.Rows.Add(_r)
+			dt.Rows.Add(row)
 		Next
 
 
-		Return _dt
+		Return dt
 	End Function
 
 	Public Sub New()

@@ -26,15 +26,10 @@ Public Class EdgeFM
 
             ' Pairs by num in settings order. A repeated num yields one entry per matching pair,
             ' and a missing num matches an empty one.
-            Dim qq =
-                (From setEl In setEls
-                 From statEl In statEls
-                 Where setEl.@num = statEl.@num
-                 Let inp = New SingleChannelInputIPRX(statEl, setEl)
-                 Select inp)?.ToList
-
-
-            Return qq
+            Return (From setEl In setEls
+                    From statEl In statEls
+                    Where setEl.@num = statEl.@num
+                    Select New SingleChannelInputIPRX(statEl, setEl))?.ToList
         End Get
     End Property
 
@@ -51,15 +46,10 @@ Public Class EdgeFM
             End If
 
 
-            Dim qq =
-                (From setEl In setEls
-                 From statEl In statEls
-                 Where setEl.@num = statEl.@num
-                 Let out = New SingleChannelOutputFM(statEl, setEl)
-                 Select out)?.ToList
-
-
-            Return qq
+            Return (From setEl In setEls
+                    From statEl In statEls
+                    Where setEl.@num = statEl.@num
+                    Select New SingleChannelOutputFM(statEl, setEl))?.ToList
         End Get
     End Property
 

@@ -18,27 +18,24 @@ Public Class EdgeQAM
             If setEls?.Count = 0 OrElse statEls?.Count = 0 Then Return Nothing
             ' Matches num as text; unmatched channels are dropped, and a repeated num gives one
             ' entry per match.
-            Dim y = From setEl In setEls
-                    From statEl In statEls
-                    Where setEl.@num = statEl.@num
-                    Let inp = New SingleChannelInputIPRX(statEl, setEl)
-                    Select inp
-            Dim x = y?.ToList
-            Return x
+            Dim channels = From setEl In setEls
+                           From statEl In statEls
+                           Where setEl.@num = statEl.@num
+                           Select New SingleChannelInputIPRX(statEl, setEl)
+            Return channels?.ToList
         End Get
     End Property
     Public ReadOnly Property Outputs As List(Of SingleChannelOutputQAM)
         Get
             Dim chanStats = m_rootstat?.Elements("output").Elements("channel")
             Dim chans = m_rootsett.Elements("qam_service")?.Elements("channel")
-            Dim y = From chan In chans
-                    From chanStat In chanStats
-                    Where chan.@num = chanStat.@num
-                    Let rfout = New SingleChannelOutputQAM(chanStat, chan)
-                    Order By rfout.Frequency
-                    Select rfout
-            Dim x = y?.ToList
-            Return x
+            Dim channels = From chan In chans
+                           From chanStat In chanStats
+                           Where chan.@num = chanStat.@num
+                           Let rfout = New SingleChannelOutputQAM(chanStat, chan)
+                           Order By rfout.Frequency
+                           Select rfout
+            Return channels?.ToList
         End Get
     End Property
     Sub New(moduleBase As TalvirioModuleBase)

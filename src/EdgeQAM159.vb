@@ -9,8 +9,7 @@ Public Class EdgeQAM159
                 ' dropped, and a repeated id gives one input per match.
                 Dim rxInputs = From rxsett In rxSetts, rxstat In m_rootStatus?.<ip_rx>...<ip_receiver>
                                Where rxsett.<id>.Value = rxstat.<id>.Value
-                               Let input = New SingleChannelInputU159(rxstat, rxsett)
-                               Select input
+                               Select New SingleChannelInputU159(rxstat, rxsett)
                 ' When nothing matches, this returns Nothing rather than an empty list.
                 If rxInputs?.Count > 0 Then
                     ' Materialize before numbering, because each enumeration of the query builds

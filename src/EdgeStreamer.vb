@@ -19,8 +19,7 @@ Public Class EdgeStreamer
             Return (From ch In MB.m_rootStatus?.Elements("ip_tx").Elements("channel")
                     From iptx In MB.m_rootSettings?.Descendants("ip_tx")
                     Where ch.@num = iptx.@num
-                    Let ipout = New SingleChannelOutputIPTX(ch, iptx, MB.DeviceName, MB.ManagementIP)
-                    Select ipout).ToList()
+                    Select New SingleChannelOutputIPTX(ch, iptx, MB.DeviceName, MB.ManagementIP)).ToList()
 
         End Get
     End Property

@@ -80,8 +80,7 @@ End Class
                 ' Dots are stripped as grouping separators before parsing Hz; "474.000.000"
                 ' becomes 474000000, which is 474 MHz after the division.
                 Double.TryParse(m_listElemOutputs.Elements("rf_frequency").Value?.Replace(".", ""), freq)
-                freq = freq / 1000000
-                Return freq
+                Return freq / 1000000
             End Get
         End Property
 
@@ -92,11 +91,10 @@ End Class
         Public ReadOnly Property IncludedServices() As Generic.List(Of ActualOutputService)
             Get
                 Dim listServices = m_listElemOutputs.Elements("services").Elements("list")
-                Dim returnList = (
-                    From elem In listServices
-                    Select elem,
-                           service = New ActualOutputService(elem) Order By service.SID
-                    ).Select(Function(c) c.service)
+                Dim returnList = From elem In listServices
+                                 Let service = New ActualOutputService(elem)
+                                 Order By service.SID
+                                 Select service
 
 
                 If returnList IsNot Nothing Then

@@ -1,8 +1,5 @@
 Imports System.Data
-Imports System.Drawing.Drawing2D
-Imports System.Runtime.CompilerServices
 Imports System.Text.RegularExpressions
-Imports System.Windows.Forms.ComponentModel.Com2Interop
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
@@ -263,12 +260,11 @@ Partial Public Class Form1
 
     Private Sub ButtonCopyToClipboard_Click(sender As Object, e As EventArgs)
 
-        Dim tabidx As Integer = TablessTabControlHeadend.SelectedIndex
         Dim currentTab As TabPage = TablessTabControlHeadend.SelectedTab
         For Each cntrl As Control In currentTab.Controls
             ' This matches the exact type name, so a class derived from DataGridView is skipped.
             ' One message is shown for each grid found.
-            If cntrl.[GetType]().Name = "DataGridView" Then
+            If cntrl.GetType().Name = "DataGridView" Then
                 Dim dgv As DataGridView = DirectCast(cntrl, DataGridView)
                 ' A grid with a single row is treated as having no data.
                 If dgv.Rows.Count > 1 Then
@@ -294,7 +290,7 @@ Partial Public Class Form1
 
     Private Sub TextBoxIP_TextChanged(sender As Object, e As EventArgs) Handles TextBoxIP.TextChanged
 
-        If Regex.IsMatch(TextBoxIP.Text, "\b(25[0-5]|2[0-4][0-9]|[01]?[0-9][0-9]?)\.(25[0-5]|2[0-4][0-9]|[01]?[0-9][0-9]?)\.(25[0-5]|2[0-4][0-9]|[01]?[0-9][0-9]?)\.(25[0-5]|2[0-4][0-9]|[01]?[0-9][0-9]?)\b") Then
+        If Regex.IsMatch(TextBoxIP.Text, g_patternIP) Then
             TextBoxIP.ForeColor = Color.Black
         Else
             TextBoxIP.ForeColor = Color.Red

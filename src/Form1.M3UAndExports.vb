@@ -158,7 +158,7 @@ Partial Public Class Form1
         ' While checked, the filter result decides whether the button stays checked. Unchecking it
         ' drops the filter. The new-row line is away meanwhile, as in TextBoxSearchM3U_TextChanged.
         DataGridViewSPTS.AllowUserToAddRows = False
-        If ButtonFilterM3U.Checked = True Then
+        If ButtonFilterM3U.Checked Then
             ButtonFilterM3U.Checked = HelperFunctions.FilterNameInSPTS(BindingSourceOutputSPTS, TextBoxSearchM3U.Text)
         Else
             BindingSourceOutputSPTS.RemoveFilter()
@@ -279,9 +279,7 @@ Partial Public Class Form1
 
     Private Sub SatipmulticastToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles _
         ButtonSaveSatipmulticast.Click
-        Dim s As String
-        s = TextBoxIP.Text
-        HelperFunctions.SaveSatipMulticastFile(s)
+        HelperFunctions.SaveSatipMulticastFile(TextBoxIP.Text)
     End Sub
 
     Private Sub BindingSourcesInitializeNew()
@@ -482,9 +480,9 @@ Partial Public Class Form1
         Dim s As String = AH.ServicesQAM
         ' The text must split into at least two parts on the line break, so an empty text or a
         ' single line with no break is not offered for saving.
-        If String.IsNullOrEmpty(s) OrElse s.Split("" & vbNewLine & "").Length < 2 Then Exit Sub
+        If String.IsNullOrEmpty(s) OrElse s.Split(vbNewLine).Length < 2 Then Exit Sub
 
-        Using saveFileDialog As SaveFileDialog = New SaveFileDialog()
+        Using saveFileDialog As New SaveFileDialog()
             saveFileDialog.Filter = "CSV files (*.csv)|*.csv"
             saveFileDialog.FilterIndex = 1
             saveFileDialog.RestoreDirectory = True

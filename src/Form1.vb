@@ -1,5 +1,4 @@
 Option Strict On
-Imports System.IO.Ports
 Imports System.ComponentModel
 
 

@@ -77,11 +77,9 @@ Public Module HelperExtensions
     ''' <remarks>Return = 0 bei Nothing</remarks>
     <Extension()>
     Public Sub ToInteger(xel As XElement, ByRef target As Integer)
-        Dim result As Boolean
-
         ' TryParse sets target to 0 on failure, so any earlier value in the caller's variable is
         ' overwritten. Input of Nothing also yields 0.
-        result = Int32.TryParse(xel?.Value, g_style, g_culture, target)
+        Int32.TryParse(xel?.Value, g_style, g_culture, target)
 
 
     End Sub
@@ -94,11 +92,9 @@ Public Module HelperExtensions
     ''' <remarks>Return = 0 bei Nothing</remarks>
     <Extension()>
     Public Sub ToInteger(xels As IEnumerable(Of XElement), ByRef target As Integer)
-        Dim result As Boolean
-
         ' Value on a sequence is the value of its first element, or Nothing when the sequence is
         ' empty, and that parses to 0.
-        result = Int32.TryParse(xels?.Value, g_style, g_culture, target)
+        Int32.TryParse(xels?.Value, g_style, g_culture, target)
 
 
     End Sub
@@ -113,9 +109,7 @@ Public Module HelperExtensions
     ''' 
     <Extension()>
     Public Function ToInteger(xels As IEnumerable(Of XElement)) As Integer
-        Dim result As Boolean
-
-        result = Int32.TryParse(xels?.Value, g_style, g_culture, ToInteger)
+        Int32.TryParse(xels?.Value, g_style, g_culture, ToInteger)
 
     End Function
 
@@ -127,9 +121,7 @@ Public Module HelperExtensions
     ''' <remarks>Return = 0 bei Nothing</remarks>
     <Extension()>
     Public Function ToDouble(xel As XElement) As Double
-        Dim result As Boolean
-
-        result = Double.TryParse(xel?.Value, g_style, g_culture, ToDouble)
+        Double.TryParse(xel?.Value, g_style, g_culture, ToDouble)
 
 
     End Function
@@ -143,9 +135,7 @@ Public Module HelperExtensions
     ''' <remarks>Return = 0 bei Nothing</remarks>
     <Extension()>
     Public Sub ToDouble(xel As XElement, ByRef target As Double)
-        Dim result As Boolean
-
-        result = Double.TryParse(xel?.Value, g_style, g_culture, target)
+        Double.TryParse(xel?.Value, g_style, g_culture, target)
 
 
     End Sub
@@ -159,9 +149,7 @@ Public Module HelperExtensions
     ''' <remarks>Return = 0 bei Nothing</remarks>
     <Extension()>
     Public Sub ToDouble(xels As IEnumerable(Of XElement), ByRef target As Double)
-        Dim result As Boolean
-
-        result = Double.TryParse(xels?.Value, g_style, g_culture, target)
+        Double.TryParse(xels?.Value, g_style, g_culture, target)
 
     End Sub
 
@@ -324,12 +312,10 @@ Public Module HelperExtensions
 
     <Extension()>
     Public Function ExtractIP4(ByVal strIP As String) As String
-        Const patternIP As String = g_patternIP
-
         If String.IsNullOrEmpty(strIP) Then Return Nothing
         ' Spaces are removed first, so "192.168. 1.10" still matches. Only the first address found
         ' is returned, and each octet is limited to 0-255.
-        Dim mtch As Match = Regex.Match(strIP.Replace(" ", ""), patternIP)
+        Dim mtch As Match = Regex.Match(strIP.Replace(" ", ""), g_patternIP)
         If mtch.Success Then
             Return mtch.Value
         Else

@@ -14,32 +14,32 @@ Module HelperFunctions
         Dim tunerstat As IEnumerable(Of XElement)
         Dim inputtype As HelperEnum.StreamerInputType = HelperEnum.StreamerInputType.DVBS
 
-        tunersett = rootsett.Elements(XName.Get("dvbs_frontends", ""))
+        tunersett = rootsett.Elements("dvbs_frontends")
         If tunersett?.Count = 0 Then
-            tunersett = rootsett.Elements(XName.Get("dvbct_frontends", ""))
+            tunersett = rootsett.Elements("dvbct_frontends")
             inputtype = HelperEnum.StreamerInputType.DVBCT
         End If
         If tunersett?.Count = 0 Then Return Nothing
 
         'set type
-        tunerstat = rootstat.Elements(XName.Get("dvbs_frontends", ""))
+        tunerstat = rootstat.Elements("dvbs_frontends")
         ' The status root falls back on its own, so the type ends up DVBCT whenever either root
         ' lacks dvbs_frontends.
         If tunerstat?.Count = 0 Then
-            tunerstat = rootstat.Elements(XName.Get("dvbct_frontends", ""))
+            tunerstat = rootstat.Elements("dvbct_frontends")
             inputtype = HelperEnum.StreamerInputType.DVBCT
         End If
 
         ' Only the first settings frontend element is searched for channels. Status channels are
         ' gathered from every frontend element.
-        Dim allChElements As IEnumerable(Of XElement) = tunersett.First.Descendants(XName.Get("channel", ""))
+        Dim allChElements As IEnumerable(Of XElement) = tunersett.First.Descendants("channel")
         If allChElements.Count = 0 Then Return Nothing
 
         ' A settings channel pairs with a status channel when both its num and its parent's num
         ' match. The attributes are compared as strings, so "01" does not match "1". Unmatched
         ' settings channels are dropped, and duplicate nums yield one entry per matching pair.
         Dim jointCh As IEnumerable(Of SingleChannelInputDVB) = From ch As XElement In allChElements
-                                                    From chStat As XElement In tunerstat.Descendants(XName.Get("channel", ""))
+                                                    From chStat As XElement In tunerstat.Descendants("channel")
                                                     Where ch.@num = chStat.@num AndAlso
                                                         ch.Parent.@num = chStat.Parent.@num
                                                     Select New SingleChannelInputDVB(chStat, ch, inputtype)
@@ -191,7 +191,6 @@ Module HelperFunctions
         ' applies.
         If parentIsFirst AndAlso item.Index = 0 Then Exit Sub
         Dim lev As Integer = item.Level
-        Dim ind As Integer = item.Index
 
         Select Case e.KeyCode
             Case Keys.Up, Keys.PageUp
@@ -277,27 +276,25 @@ Module HelperFunctions
 
         dgv.DataSource = Nothing
         'set the new numbering
-        Dim sort As BindingSource = bs
         ' Starting at 1, the counting loop leaves ind at row count + 1.
         Dim ind As Integer = 1
         For Each ch As DataRowView In bs
             ind += 1
         Next
-        ' ServiceType 2 matches VideoTypeEnum.Radio. For example, 10 rows with 3 radio give the
-        ' radio rows Nr 11, 12 and 13, so they come last when sorted by Nr before the renumbering.
-        sort.Filter = "ServiceType = 2"
+        ' For example, 10 rows with 3 radio give the radio rows Nr 11, 12 and 13, so they come
+        ' last when sorted by Nr before the renumbering.
+        bs.Filter = "ServiceType = " & CInt(HelperEnum.VideoTypeEnum.Radio)
         For Each ch As DataRowView In bs
             ch("Nr") = ind
             ind += 1
         Next
-        sort.EndEdit()
-        sort.RemoveFilter()
+        bs.EndEdit()
+        bs.RemoveFilter()
         ' The renumbering below follows the current order, so the rows are put in Nr order first,
         ' whatever column the grid was sorted by.
-        sort.Sort = "Nr"
+        bs.Sort = "Nr"
         'repairs after sorting
-        sort.ResetBindings(False)
-        sort = Nothing
+        bs.ResetBindings(False)
 
         dgv.DataSource = bs
         SortServicesSequential(dgv, bs, 1)
@@ -340,8 +337,7 @@ Module HelperFunctions
             End Select
         Next
         ' The pattern uses the untrimmed text, so surrounding spaces are part of the match.
-        Dim f As String = "Name Like '%" & escaped.ToString & "%'"
-        bs.Filter = f
+        bs.Filter = "Name Like '%" & escaped.ToString & "%'"
         Return True
     End Function
 

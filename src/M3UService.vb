@@ -48,12 +48,10 @@ Public Class M3UService
         End If
         IsValid = True
 
-        Dim groups As GroupCollection
-        groups = matchNumberAlias.Groups
+        Dim groups As GroupCollection = matchNumberAlias.Groups
         ' A failed parse sets the target to 0, so a missing or empty group yields 0.
         Int32.TryParse(groups.Item("number")?.Value, Me.Number)
         Me.Alias = groups.Item("servicename")?.Value
-        groups = Nothing
 
         groups = matchIpPort.Groups
         Me.Protocol = groups.Item("protocol")?.Value
@@ -63,7 +61,6 @@ Public Class M3UService
         Int32.TryParse(groups.Item("tsid")?.Value, Me.TSID)
         Int32.TryParse(groups.Item("onid")?.Value, Me.ONID)
         Int32.TryParse(groups.Item("sid")?.Value, Me.SID)
-        groups = Nothing
         ' A line whose ids are all 0 counts as plain.
         Me.IsSatip = (Me.TSID + Me.ONID + Me.SID) > 0
     End Sub
@@ -77,14 +74,10 @@ Public Class M3UService
 
     ReadOnly Property PhilipsXElement As XElement
         Get
-
-            Dim multicastUrl As String = $"multicast://{Me.IPAddress}:{Me.Port}/0/0/0/VBR"
-            Dim SERVICENAME As String = Me.Alias
-
             Return (<Channel>
-                        <Multicast url=<%= multicastUrl %>>
+                        <Multicast url=<%= $"multicast://{Me.IPAddress}:{Me.Port}/0/0/0/VBR" %>>
                         </Multicast>
-                        <Setup presetnumber="0" name=<%= SERVICENAME %> blank="0" skip="0" FreePKG="0" PayPKG1="0" PayPKG2="0" logo=""
+                        <Setup presetnumber="0" name=<%= Me.Alias %> blank="0" skip="0" FreePKG="0" PayPKG1="0" PayPKG2="0" logo=""
                             TTV1="0" TTV2="0" TTV3="0" TTV4="0" TTV5="0" TTV6="0" TTV7="0" TTV8="0" TTV9="0" TTV10="0">
                         </Setup>
                     </Channel>)

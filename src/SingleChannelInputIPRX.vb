@@ -208,19 +208,18 @@ Public Class SingleChannelInputIPRX : Inherits SingleChannelStatus
                     ' defines it; a failed parse leaves 0.
                     [Enum].TryParse(.<type>?.@dez, serviceTypeENum)
                     Me.ServiceType = serviceTypeENum
-                    dez = 0
                     Integer.TryParse(.<type>?.@dez, dez)
                     ' These labels are the ones SingleChannelOutputIPTX.ServiceType maps back to
                     ' enum values. Other codes fall back to the type element's text, which is
                     ' Nothing if that element is absent.
                     Select Case dez
-                        Case 1
+                        Case HelperEnum.VideoTypeEnum.SD
                             Me.SType = "SD-TV"
-                        Case 2
+                        Case HelperEnum.VideoTypeEnum.Radio
                             Me.SType = "Radio"
-                        Case 25
+                        Case HelperEnum.VideoTypeEnum.HD
                             Me.SType = "HD-TV"
-                        Case 31
+                        Case HelperEnum.VideoTypeEnum.UHD
                             Me.SType = "HEVC-DTV"
                         Case Else
                             Me.SType = .<type>.Value

@@ -104,8 +104,7 @@ Public Class SingleChannelInputU159
             ' per entry.
             Dim usedMuxes = From ts In m_tsmuxes, rxid In ts...<rx_id>
                             Where rxid.Value = ID
-                            Let uts = New SingleTSMultiplexU159(ts)
-                            Select uts
+                            Select New SingleTSMultiplexU159(ts)
             Return usedMuxes?.ToList
         End Get
     End Property

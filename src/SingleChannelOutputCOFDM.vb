@@ -35,8 +35,7 @@ Public Class SingleChannelOutputCOFDM
         Get
 
             Dim res As Double
-            Dim s As String = m_settChan.Elements("output").Elements("carrier_frequency").Value
-            Double.TryParse(s, g_style, g_culture, res)
+            Double.TryParse(m_settChan.Elements("output").Elements("carrier_frequency").Value, g_style, g_culture, res)
             Return res
 
         End Get
@@ -86,10 +85,9 @@ Public Class SingleChannelOutputCOFDM
     Private Function GetServices() As List(Of SingleChannelInputIPRX.IncludedService)
         ' Inputs are matched to this output by AliasFull and the first match wins. Nothing is
         ' returned when no input matches or status is absent.
-        Dim s = m_rootStatus?.Elements("ip_rx").Elements("channel")?.Select(Function(el) New SingleChannelInputIPRX(el, m_settChan))
+        Dim inputs = m_rootStatus?.Elements("ip_rx").Elements("channel")?.Select(Function(el) New SingleChannelInputIPRX(el, m_settChan))
 
-        s?.Where(Function(el) el.AliasFull = Me.AliasFull)
-        Dim inp As SingleChannelInputIPRX = s?.Where(Function(el) el.AliasFull = Me.AliasFull).FirstOrDefault()
+        Dim inp As SingleChannelInputIPRX = inputs?.Where(Function(el) el.AliasFull = Me.AliasFull).FirstOrDefault()
 
         Return inp?.IncludedServices
     End Function
@@ -109,15 +107,14 @@ Public Class SingleChannelOutputCOFDM
 
             ' Pairs each settings ip_rx with the status channel that has the same num attribute.
             ' This is a full cross join and is rebuilt on every property read.
-            Dim s = From setEl In setEls
+            Dim inputs = From setEl In setEls
                     From statEl In statEls
                     Where setEl.@num = statEl.@num
-                    Let inp = New SingleChannelInputIPRX(statEl, setEl)
-                    Select inp
+                    Select New SingleChannelInputIPRX(statEl, setEl)
 
-            Dim inp2 As SingleChannelInputIPRX = s?.Where(Function(el) el.AliasFull = Me.AliasFull).FirstOrDefault()
+            Dim input As SingleChannelInputIPRX = inputs?.Where(Function(el) el.AliasFull = Me.AliasFull).FirstOrDefault()
 
-            Dim resList = inp2?.IPsA
+            Dim resList = input?.IPsA
 
             ' The same placeholder is returned when no input carries this output's AliasFull.
             If resList Is Nothing Then
@@ -140,15 +137,14 @@ Public Class SingleChannelOutputCOFDM
                 Return New List(Of String) From {"n.a."}
             End If
 
-            Dim s = From setEl In setEls
+            Dim inputs = From setEl In setEls
                     From statEl In statEls
                     Where setEl.@num = statEl.@num
-                    Let inp = New SingleChannelInputIPRX(statEl, setEl)
-                    Select inp
+                    Select New SingleChannelInputIPRX(statEl, setEl)
 
-            Dim inp2 = s?.Where(Function(el) el.AliasFull = Me.AliasFull).FirstOrDefault()
+            Dim input = inputs?.Where(Function(el) el.AliasFull = Me.AliasFull).FirstOrDefault()
 
-            Dim resList = inp2?.IPsB
+            Dim resList = input?.IPsB
 
             If resList Is Nothing Then
                 resList = New List(Of String)

@@ -68,7 +68,7 @@ Public Class SingleChannelOutputIPTX : Inherits SingleChannelStatus
             ' service as missing or unassigned, and each access reruns the Name regex.
             [Enum].TryParse(m_statChan?.<data_port>?.Where(Function(d) d.@num = "1")?.<status>.Value, status)
             If status <> HelperEnum.StateOffErrorOk.off Then
-                If Name.Contains(("service not found")) OrElse Name.Contains(("unassigned")) Then status = HelperEnum.StateOffErrorOk.error
+                If Name.Contains("service not found") OrElse Name.Contains("unassigned") Then status = HelperEnum.StateOffErrorOk.error
             End If
             Return status
         End Get
@@ -98,7 +98,7 @@ Public Class SingleChannelOutputIPTX : Inherits SingleChannelStatus
             ' Same rule as StatusA, for data port "2".
             [Enum].TryParse(m_statChan?.<data_port>?.Where(Function(d) d.@num = "2")?.<status>.Value, status)
             If status <> HelperEnum.StateOffErrorOk.off Then
-                If Name.Contains(("service not found")) OrElse Name.Contains(("unassigned")) Then status = HelperEnum.StateOffErrorOk.error
+                If Name.Contains("service not found") OrElse Name.Contains("unassigned") Then status = HelperEnum.StateOffErrorOk.error
             End If
             Return status
         End Get

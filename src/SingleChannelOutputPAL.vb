@@ -12,8 +12,7 @@ Public Class SingleChannelOutputPAL
     Public ReadOnly Property SID As Integer
         Get
             Dim res As Integer
-            Dim s As String = m_statChan.Elements("sid").Value
-            Integer.TryParse(s, res)
+            Integer.TryParse(m_statChan.Elements("sid").Value, res)
             Return res
         End Get
     End Property
@@ -25,10 +24,9 @@ Public Class SingleChannelOutputPAL
     Public ReadOnly Property Frequency As Double
         Get
             Dim res As Double
-            Dim s As String = m_settChan.Elements("picture_carrier_frequency").Value
             ' Parsed with the shared g_style and g_culture rather than the current culture. A
             ' failed parse gives 0.
-            Double.TryParse(s, g_style, g_culture, res)
+            Double.TryParse(m_settChan.Elements("picture_carrier_frequency").Value, g_style, g_culture, res)
             Return res
         End Get
     End Property
@@ -55,32 +53,28 @@ Public Class SingleChannelOutputPAL
     Public ReadOnly Property PCR As Integer
         Get
             Dim res As Integer
-            Dim s As String = m_statChan.Elements("pid").Elements("pcr").Value
-            Integer.TryParse(s, res)
+            Integer.TryParse(m_statChan.Elements("pid").Elements("pcr").Value, res)
             Return res
         End Get
     End Property
     Public ReadOnly Property VPID As Integer
         Get
             Dim res As Integer
-            Dim s As String = m_statChan.Elements("pid").Elements("video").Value
-            Integer.TryParse(s, res)
+            Integer.TryParse(m_statChan.Elements("pid").Elements("video").Value, res)
             Return res
         End Get
     End Property
     Public ReadOnly Property A1PID As Integer
         Get
             Dim res As Integer
-            Dim s As String = m_statChan.Elements("pid").Elements("audio_a").Value
-            Integer.TryParse(s, res)
+            Integer.TryParse(m_statChan.Elements("pid").Elements("audio_a").Value, res)
             Return res
         End Get
     End Property
     Public ReadOnly Property A2PID As Integer
         Get
             Dim res As Integer
-            Dim s As String = m_statChan.Elements("pid").Elements("audio_b").Value
-            Integer.TryParse(s, res)
+            Integer.TryParse(m_statChan.Elements("pid").Elements("audio_b").Value, res)
             Return res
         End Get
     End Property

@@ -153,8 +153,7 @@ Public Class SingleChannelOutputQAM
             If setChannels?.Count = 0 OrElse statChannels?.Count = 0 Then Return New List(Of String) From {"n.a."}
             Dim inputs = From setEl In setChannels, statEl In statChannels
                          Where setEl.@num = statEl.@num
-                         Let inp = New SingleChannelInputIPRX(statEl, setEl)
-                         Select inp
+                         Select New SingleChannelInputIPRX(statEl, setEl)
             Dim singlechannel = inputs?.Where(Function(el) el.AliasFull = Me.AliasFull).First()
             If usedmain Then
                 Return If(singlechannel.IPsA, New List(Of String) From {"n.a."})

@@ -104,7 +104,7 @@ Public Class SingleChannelOutputQAM159
         Get
             ' The ts_no of the channel picks the multiplex by id. Only the first match is
             ' used, and Nothing when none exists.
-            Dim aliases = m_tsmuxes.Where(Function(ts) ts.Elements("id").Value = m_settChan?.Elements("ts_no")?.Value).Select(Function(ts) New With {ts, .uts = New SingleTSMultiplexU159(ts)}).Select(Function(c) c.uts)
+            Dim aliases = m_tsmuxes.Where(Function(ts) ts.Elements("id").Value = m_settChan?.Elements("ts_no")?.Value).Select(Function(ts) New SingleTSMultiplexU159(ts))
             Return If(aliases.Count > 0, aliases?.First, Nothing)
         End Get
     End Property
@@ -114,7 +114,7 @@ Public Class SingleChannelOutputQAM159
                 ' Main inputs are rx_id elements under a grandparent with num="1". Each rx_id
                 ' is paired with every ip_receiver and kept where the ids match, so a repeated
                 ' rx_id gives a repeated input.
-                Dim ipinputs = UsedTSAlias?._tsoutput.Descendants("rx_id").Where(Function(rx) rx.Parent?.Parent?.@num = "1").SelectMany(Function(rx) m_rootSettings.Elements("ip_rx").Descendants("ip_receiver"), Function(rx, iprx) New With {rx, iprx}).Where(Function(c) c.rx.Value = c.iprx.Elements("id").Value).Select(Function(c) New With {c, .uinput = New UsedIPInput(c.iprx)}).Select(Function(c) c.uinput)
+                Dim ipinputs = UsedTSAlias?._tsoutput.Descendants("rx_id").Where(Function(rx) rx.Parent?.Parent?.@num = "1").SelectMany(Function(rx) m_rootSettings.Elements("ip_rx").Descendants("ip_receiver"), Function(rx, iprx) New With {rx, iprx}).Where(Function(c) c.rx.Value = c.iprx.Elements("id").Value).Select(Function(c) New UsedIPInput(c.iprx))
                 Return ipinputs.ToList
             Else
                 Return Nothing
@@ -126,7 +126,7 @@ Public Class SingleChannelOutputQAM159
             If UsedTSAlias IsNot Nothing Then
                 ' An rx_id whose grandparent has no num attribute, or no grandparent at all,
                 ' lands here, because VB treats Nothing as "" when comparing strings.
-                Dim ipinputs = UsedTSAlias._tsoutput.Descendants("rx_id").Where(Function(rx) rx.Parent?.Parent?.@num <> "1").SelectMany(Function(rx) m_rootSettings.Elements("ip_rx").Descendants("ip_receiver"), Function(rx, iprx) New With {rx, iprx}).Where(Function(c) c.rx.Value = c.iprx.Elements("id").Value).Select(Function(c) New With {c, .uinput = New UsedIPInput(c.iprx)}).Select(Function(c) c.uinput)
+                Dim ipinputs = UsedTSAlias._tsoutput.Descendants("rx_id").Where(Function(rx) rx.Parent?.Parent?.@num <> "1").SelectMany(Function(rx) m_rootSettings.Elements("ip_rx").Descendants("ip_receiver"), Function(rx, iprx) New With {rx, iprx}).Where(Function(c) c.rx.Value = c.iprx.Elements("id").Value).Select(Function(c) New UsedIPInput(c.iprx))
                 Return ipinputs.ToList
             Else
                 Return Nothing

@@ -9,7 +9,7 @@ Public MustInherit Class SingleChannelStatus
                     ' An ok, on or locked status becomes error when ts_lock is present with any
                     ' text other than "true". A missing or empty ts_lock leaves it ok.
                     Dim tsLock = m_statChan?.Elements("ts_lock").Value
-                    If Not [String].IsNullOrEmpty(tsLock) AndAlso tsLock <> "true" Then
+                    If Not String.IsNullOrEmpty(tsLock) AndAlso tsLock <> "true" Then
                         ret = StateOffErrorOk.error
                     Else
                         ret = StateOffErrorOk.ok

@@ -91,9 +91,8 @@ Public Class SingleChannelInputDVB
             If JESS Then
                 ' Picks the ub_id whose num equals ub_chan. First throws when JESS is on and no
                 ' ub_id matches.
-                Return CInt(
-                    m_settChan.Parent.Elements("ub_id").Where(Function(el) el.@num = m_settChan.Elements("ub_chan").Value).
-                    Select(Function(el) CInt(el.@num)).First())
+                Return m_settChan.Parent.Elements("ub_id").Where(Function(el) el.@num = m_settChan.Elements("ub_chan").Value).
+                    Select(Function(el) CInt(el.@num)).First()
             Else
                 Return 0
             End If
@@ -103,11 +102,9 @@ Public Class SingleChannelInputDVB
         Get
             If JESS Then
                 ' A non-numeric ub_freq gives 0. First throws when no ub_id matches ub_chan.
-                Return CInt(
-                    m_settChan.Parent.Elements("ub_id").Where(Function(el) el.@num = m_settChan.Elements("ub_chan").Value).
-                    Select(Function(el As XElement) New With {el, .val = el.Elements("ub_freq").Value}).
-                    Select(Function(c) If(IsNumeric(c.val), CInt(c.val), 0)).First()
-                    )
+                Return m_settChan.Parent.Elements("ub_id").Where(Function(el) el.@num = m_settChan.Elements("ub_chan").Value).
+                    Select(Function(el) el.Elements("ub_freq").Value).
+                    Select(Function(freq) If(IsNumeric(freq), CInt(freq), 0)).First()
             Else
                 Return 0
             End If

@@ -154,9 +154,7 @@ Public Class TalvirioHeadend
             RaiseEvent SingleModuleAdded(mb)
         Next
         ' The name comes from the first module base of this load.
-        Dim devname = $"TALVIRIO {DeviceXmls.ModuleBases(0).DisplayName} loaded"
-        Status = devname
-        Dim h = DeviceXmls.ModuleBases
+        Status = $"TALVIRIO {DeviceXmls.ModuleBases(0).DisplayName} loaded"
         If m_modules?.Count > 1 Then
             sb.Append("Headend already include some devices.")
             sb.Append(vbCrLf)
@@ -170,12 +168,10 @@ Public Class TalvirioHeadend
                 Return
             End If
         End If
-        If True Then
-            RaiseEvent DeviceAdded()
-            ' As with the controller load, DeviceAdded handlers run before this flag changes and
-            ' still see the previous value.
-            ControllerLoaded = False
-        End If
+        RaiseEvent DeviceAdded()
+        ' As with the controller load, DeviceAdded handlers run before this flag changes and
+        ' still see the previous value.
+        ControllerLoaded = False
     End Sub
     ''' <summary>
     ''' Every module base, from either load path, enters m_modules through this handler; the list is
@@ -183,8 +179,7 @@ Public Class TalvirioHeadend
     ''' </summary>
     Private Sub SingleModuleAdded_Added(moduleBase As TalvirioModuleBase) Handles Me.SingleModuleAdded
         If m_modules Is Nothing Then m_modules = New List(Of TalvirioModule)
-        Dim am = New TalvirioModule(moduleBase)
-        m_modules.Add(am)
+        m_modules.Add(New TalvirioModule(moduleBase))
     End Sub
     ''' <summary>
     ''' The tree is cleared even when there is nothing to show. Module types not listed below get no
@@ -248,20 +243,14 @@ Public Class TalvirioHeadend
         If dataport.ToLower() = "b" Then
             query.ToList().ForEach(Sub(output)
                                        lineNr += 1
-                                       Dim rdbg = output
                                        ' Each entry is two lines, e.g. "#EXTINF:0,3. <Name>" then
                                        ' "<Protocol>://<IpB>:<PortB>"; numbering starts at 1.
-                                       Dim temp = $"#EXTINF:0,{lineNr}. {output.Name}{vbCrLf}{output.Protocol}://{output.IpB}:{output.PortB}"
-                                       lines.Add(temp)
-                                       rdbg = Nothing
+                                       lines.Add($"#EXTINF:0,{lineNr}. {output.Name}{vbCrLf}{output.Protocol}://{output.IpB}:{output.PortB}")
                                    End Sub)
         Else
             query.ToList().ForEach(Sub(output)
                                        lineNr += 1
-                                       Dim rdbg = output
-                                       Dim temp = $"#EXTINF:0,{lineNr}. {output.Name}{vbCrLf}{output.Protocol}://{output.IpA}:{output.PortA}"
-                                       lines.Add(temp)
-                                       rdbg = Nothing
+                                       lines.Add($"#EXTINF:0,{lineNr}. {output.Name}{vbCrLf}{output.Protocol}://{output.IpA}:{output.PortA}")
                                    End Sub)
         End If
         Return String.Join(vbCrLf, lines)
@@ -300,29 +289,26 @@ Public Class TalvirioHeadend
         Dim numOutputIPTXOverall = 0
         ' The query is deferred: the loop runs it over Modules.
         Dim queryIPTX = From m In Modules Where m.SubCategory = HelperEnum.ModuleSubCategory.EdgeStreamer Select m
-        numOutputIPTXOverall = 0
         For Each ams In queryIPTX
             Dim dispname = ams.DisplayName
             Dim ip = ams.ManagementIP
             For Each output In ams.EdgeStreamer.IpOutputs
                 numOutputIPTXOverall += 1
                 Dim row = t.NewRow()
-                Dim _output = output
                 row("Nr") = numOutputIPTXOverall
-                row("Name") = _output.Name
-                row("Type") = _output.TSType
-                row("Protocol") = _output.Protocol.ToString()
-                row("IP A") = _output.IpA
-                row("Port A") = _output.PortA
-                row("Status A") = _output.StatusA.ToString()
-                row("IP B") = _output.IpB
-                row("Port B") = _output.PortB
-                row("Status B") = _output.StatusB.ToString()
-                row("TSID") = _output.TSID
-                row("ONID") = _output.ONID
+                row("Name") = output.Name
+                row("Type") = output.TSType
+                row("Protocol") = output.Protocol.ToString()
+                row("IP A") = output.IpA
+                row("Port A") = output.PortA
+                row("Status A") = output.StatusA.ToString()
+                row("IP B") = output.IpB
+                row("Port B") = output.PortB
+                row("Status B") = output.StatusB.ToString()
+                row("TSID") = output.TSID
+                row("ONID") = output.ONID
                 row("Device") = dispname
                 row("Device IP") = ip
-                _output = Nothing
                 t.Rows.Add(row)
             Next
         Next
@@ -338,9 +324,8 @@ Public Class TalvirioHeadend
                 Sub(output)
                     numOutputIPTXOverall += 1
                     Dim row = t.NewRow()
-                    Dim _output = output
                     row("Nr") = numOutputIPTXOverall
-                    Dim name = _output.Name
+                    Dim name = output.Name
                     If Not String.IsNullOrEmpty(name) Then
                         ' Turns "A, B" into "B (A)", e.g. "Prog, Net" becomes "Net (Prog)". The
                         ' lazy first group stops at the first ", " and the second group stops at
@@ -349,19 +334,18 @@ Public Class TalvirioHeadend
                         If match.Success Then name = $"{match.Groups(2).Value} ({match.Groups(1).Value})"
                     End If
                     row("Name") = name
-                    row("Type") = _output.TSType
-                    row("Protocol") = _output.Protocol.ToString()
-                    row("IP A") = _output.IpA
-                    row("Port A") = _output.PortA
-                    row("Status A") = _output.StatusA.ToString()
-                    row("IP B") = _output.IpB
-                    row("Port B") = _output.PortB
-                    row("Status B") = _output.StatusB.ToString()
-                    row("TSID") = _output.TSID
-                    row("ONID") = _output.ONID
+                    row("Type") = output.TSType
+                    row("Protocol") = output.Protocol.ToString()
+                    row("IP A") = output.IpA
+                    row("Port A") = output.PortA
+                    row("Status A") = output.StatusA.ToString()
+                    row("IP B") = output.IpB
+                    row("Port B") = output.PortB
+                    row("Status B") = output.StatusB.ToString()
+                    row("TSID") = output.TSID
+                    row("ONID") = output.ONID
                     row("Device") = displayname
                     row("Device IP") = ip
-                    _output = Nothing
                     t.Rows.Add(row)
                 End Sub)
         Next
@@ -387,23 +371,21 @@ Public Class TalvirioHeadend
                 If output.TSType = HelperEnum.TSType.SPTS Then
                     num += 1
                     Dim row = t.NewRow()
-                    Dim _output = output
                     row("Nr") = num
-                    row("Name") = _output.Name
-                    row("Protocol") = _output.Protocol.ToString()
-                    row("IP A") = _output.IpA
-                    row("Port A") = _output.PortA
-                    row("Status A") = _output.StatusA.ToString()
-                    row("IP B") = _output.IpB
-                    row("Port B") = _output.PortB
-                    row("Status B") = _output.StatusB.ToString()
-                    row("TSID") = _output.TSID
-                    row("ONID") = _output.ONID
-                    row("SID") = _output.SID
-                    row("ServiceType") = _output.ServiceType
+                    row("Name") = output.Name
+                    row("Protocol") = output.Protocol.ToString()
+                    row("IP A") = output.IpA
+                    row("Port A") = output.PortA
+                    row("Status A") = output.StatusA.ToString()
+                    row("IP B") = output.IpB
+                    row("Port B") = output.PortB
+                    row("Status B") = output.StatusB.ToString()
+                    row("TSID") = output.TSID
+                    row("ONID") = output.ONID
+                    row("SID") = output.SID
+                    row("ServiceType") = output.ServiceType
                     row("Device") = dispname
                     row("Device IP") = ip
-                    _output = Nothing
                     t.Rows.Add(row)
                 End If
 
@@ -449,14 +431,12 @@ Public Class TalvirioHeadend
                     num += 1
                     Dim row = t.NewRow()
 
-                    Dim feType = input.FrontendType.ToString()
                     Dim alias_ = input.Alias
                     Dim type = input.Type.ToString()
                     If type.ToUpper().Contains("DVB") Then
                         ' Expects the enum text to start with "DVB": "DVBS2" becomes "DVB-S2".
                         type = type.Insert(3, "-")
                     End If
-                    Dim dvbInput = input.Input
                     Dim sat = input.Sat
                     Dim freq = input.Frequency
                     Dim pol = input.Polarisation
@@ -533,7 +513,6 @@ Public Class TalvirioHeadend
                 num += 1
                 Dim row = t.NewRow()
 
-                Dim nr = num
                 Dim status = output.Status.ToString
                 Dim alias_ = output.UsedTSAlias?.Alias
                 Dim freq = output.Frequency
@@ -566,7 +545,7 @@ Public Class TalvirioHeadend
                     backupIPRX = String.Join(vbCrLf, output.UsedInputsBackup.Select(Function(w) w.IPDest & ":" & w.IPPort))
                 End If
 
-                row("Nr") = nr
+                row("Nr") = num
                 row("Status") = status
                 row("Type") = "DVB-C"
                 row("Frequency") = freq
@@ -600,18 +579,16 @@ Public Class TalvirioHeadend
                     Console.WriteLine("i= " & num)
                     Dim row = t.NewRow()
 
-                    Dim nr = num
                     Dim status = output.Status.ToString()
                     Dim alias_ = output.Alias
-                    Dim _type = output.Modulation
                     Dim freq = output.Frequency
                     Dim qamo = output.QAMOrder
                     Dim sr = output.Symbolrate
                     Dim tsid = output.TSID
                     Dim onid = output.ONID
                     ' Each source appears as its ToString text, one per line.
-                    Dim mainIPRX = String.Join(vbCrLf, (From m2 In output.SourcesMain Select m2))
-                    Dim backupIPRX = String.Join(vbCrLf, (From m2 In output.SourcesBackup Select m2))
+                    Dim mainIPRX = String.Join(vbCrLf, output.SourcesMain)
+                    Dim backupIPRX = String.Join(vbCrLf, output.SourcesBackup)
                     Dim services = New List(Of String)()
                     Dim sid = New List(Of String)()
                     Dim stype = New List(Of String)()
@@ -622,7 +599,7 @@ Public Class TalvirioHeadend
                             stype.Add(service.SType)
                         End Sub)
 
-                    row("Nr") = nr
+                    row("Nr") = num
                     row("Status") = status
                     row("Type") = "DVB-C"
                     row("Alias") = alias_
@@ -653,10 +630,8 @@ Public Class TalvirioHeadend
                 num += 1
                 Dim row = t.NewRow()
 
-                Dim nr = num
                 Dim status = output.Status.ToString
                 Dim alias_ = output.Alias
-                Dim _type = output.Modulation
                 Dim freq = output.Frequency
                 ' Written as 0 because COFDM has no QAM order or symbol rate; Type below comes
                 ' from the output's Standard instead of the fixed "DVB-C".
@@ -664,8 +639,8 @@ Public Class TalvirioHeadend
                 Dim sr = 0.0
                 Dim tsid = output.TSID
                 Dim onid = output.ONID
-                Dim mainIPRX = String.Join(vbCrLf, (From m2 In output.SourcesMain Select m2))
-                Dim backupIPRX = String.Join(vbCrLf, (From m2 In output.SourcesBackup Select m2))
+                Dim mainIPRX = String.Join(vbCrLf, output.SourcesMain)
+                Dim backupIPRX = String.Join(vbCrLf, output.SourcesBackup)
 
                 Dim servnames = New List(Of String)()
                 Dim servids = New List(Of String)()
@@ -677,7 +652,7 @@ Public Class TalvirioHeadend
                         servtype.Add(service.SType)
                     End Sub)
 
-                row("Nr") = nr
+                row("Nr") = num
                 row("Status") = status
                 row("Type") = output.Standard
                 row("Alias") = alias_
@@ -825,16 +800,14 @@ Public Class TalvirioHeadend
                     ' inside the output loop below it skips only one output.
                     If m.QAM159?.Outputs Is Nothing Then Continue For
                     For Each output As SingleChannelOutputQAM159 In m.QAM159.Outputs
-                        Dim ausgabe As String = ""
-                        ausgabe = $"DVB-C;{output.Frequency};{output.QAMOrder};{output.Symbolrate};{output.ActualOutput?.TSID};{output.ActualOutput?.ONID}"
+                        Dim ausgabe As String = $"DVB-C;{output.Frequency};{output.QAMOrder};{output.Symbolrate};{output.ActualOutput?.TSID};{output.ActualOutput?.ONID}"
                         ' When ActualOutput is Nothing this also skips the output, so emitted
                         ' lines never carry the empty TSID and ONID the ?. above could produce.
                         If output.ActualOutput?.IncludedServices Is Nothing Then Continue For
                         For Each actserv As ActualOutputService In output.ActualOutput.IncludedServices
-                            Dim serviceLine = ""
                             ' Semicolons in names become "-" so a name cannot add a field; commas
                             ' become "." here and for COFDM, but not for U154/U158.
-                            serviceLine = $"{incrementingLineNumber};{actserv.Name?.Replace(";", "-").Replace(",", ".")};{actserv.SID};{actserv.SType};{If(actserv.IsRunning, "running", "not running")}"
+                            Dim serviceLine = $"{incrementingLineNumber};{actserv.Name?.Replace(";", "-").Replace(",", ".")};{actserv.SID};{actserv.SType};{If(actserv.IsRunning, "running", "not running")}"
                             incrementingLineNumber += 1
                             Datensaetze.Add(serviceLine & ";" & ausgabe)
                         Next
@@ -842,14 +815,12 @@ Public Class TalvirioHeadend
                 Case HelperEnum.ModuleType.U158, HelperEnum.ModuleType.U154
                     If m.QAM?.Outputs Is Nothing Then Continue For
                     For Each output As SingleChannelOutputQAM In m.QAM.Outputs
-                        Dim ausgabe As String = ""
-                        ausgabe = $"DVB-C;{output.Frequency};{output.QAMOrder};{output.Symbolrate};{output.TSID};{output.ONID}"
+                        Dim ausgabe As String = $"DVB-C;{output.Frequency};{output.QAMOrder};{output.Symbolrate};{output.TSID};{output.ONID}"
                         If output.Services Is Nothing Then Continue For
                         For Each _input As SingleChannelInputIPRX.IncludedService In output.Services
-                            Dim ausgabeserv = ""
                             ' These modules give no running state, so the column is always
                             ' "running".
-                            ausgabeserv = $"{incrementingLineNumber};{_input.Name?.Replace(";", "-")};{_input.SID};{_input.SType};{"running"}"
+                            Dim ausgabeserv = $"{incrementingLineNumber};{_input.Name?.Replace(";", "-")};{_input.SID};{_input.SType};running"
                             incrementingLineNumber += 1
                             Datensaetze.Add(ausgabeserv & ";" & ausgabe)
                         Next
@@ -857,13 +828,11 @@ Public Class TalvirioHeadend
                 Case HelperEnum.ModuleType.U174
                     If m.COFDM?.Outputs Is Nothing Then Continue For
                     For Each output As SingleChannelOutputCOFDM In m.COFDM.Outputs
-                        Dim ausgabe As String = ""
                         ' COFDM has no QAM order or symbol rate; both fields are written as 0.
-                        ausgabe = $"{output.Standard};{output.Frequency};0;0;{output.TSID};{output.ONID}"
+                        Dim ausgabe As String = $"{output.Standard};{output.Frequency};0;0;{output.TSID};{output.ONID}"
                         If output.Services Is Nothing Then Continue For
                         For Each _input As SingleChannelInputIPRX.IncludedService In output.Services
-                            Dim ausgabeserv = ""
-                            ausgabeserv = $"{incrementingLineNumber};{_input.Name?.Replace(";", "-").Replace(",", ".")};{_input.SID};{_input.SType};{"running"}"
+                            Dim ausgabeserv = $"{incrementingLineNumber};{_input.Name?.Replace(";", "-").Replace(",", ".")};{_input.SID};{_input.SType};running"
                             incrementingLineNumber += 1
                             Datensaetze.Add(ausgabeserv & ";" & ausgabe)
                         Next

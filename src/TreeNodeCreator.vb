@@ -208,7 +208,7 @@ Friend Class TreeNodeCreator
             For Each output As SingleChannelOutputIPTX In streamer.IpOutputs
 
                 Dim outputIptxNode = CreateNodeStreamerOutput(output)
-                outputNode.Nodes.Add(CreateNodeStreamerOutput(output))
+                outputNode.Nodes.Add(outputIptxNode)
 
                 'mark the parent red if a stream of a child is red
                 If outputIptxNode.Nodes.Cast(Of TreeNode).Any(Function(stream) stream.ForeColor = Color.Red) Then
@@ -243,10 +243,8 @@ Friend Class TreeNodeCreator
     End Function
 
     Protected Friend Function CreateNodeStreamerOutput(ByVal output As SingleChannelOutputIPTX) As TreeNode
-        Dim outputNode As TreeNode
-
         ' The tooltip lists address A and address B on separate lines.
-        outputNode = CreateTreeNode("IPTX " & output.Number.ToString & ": " & output.Name, output.IpA & vbNewLine & output.IpB)
+        Dim outputNode As TreeNode = CreateTreeNode("IPTX " & output.Number.ToString & ": " & output.Name, output.IpA & vbNewLine & output.IpB)
         Dim strDataText As String = output.TSType.ToString
 
         Dim dataANode As TreeNode = CreateTreeNode("Data A: " & output.IpA & ":" & output.PortA, strDataText)
@@ -542,7 +540,7 @@ Friend Class TreeNodeCreator
             For Each output As SingleChannelOutputIPTX In descr.IpOutputs
 
                 Dim outputIptxNode = CreateNodeStreamerOutput(output)
-                outputNode.Nodes.Add(CreateNodeStreamerOutput(output))
+                outputNode.Nodes.Add(outputIptxNode)
 
                 'mark the parent red if a child is red
                 If outputIptxNode.ForeColor = Color.Red Then

@@ -1,7 +1,5 @@
 Imports System.Net
 Imports System.Xml.XPath
-Imports HelperEnum
-Imports HelperInterfaces
 
 ''' <summary>
 ''' Holds the status and settings roots of one headend device, loaded from its IP or from two local
@@ -54,9 +52,8 @@ Public Class XmlContainer
     Private m_failedProcessing As Boolean
     Public Overloads Sub LoadXmls(ip As String)
         Dim xmlip = ip.Trim()
-        Const pattern As String = "\b(25[0-5]|2[0-4][0-9]|[01]?[0-9][0-9]?)\.(25[0-5]|2[0-4][0-9]|[01]?[0-9][0-9]?)\.(25[0-5]|2[0-4][0-9]|[01]?[0-9][0-9]?)\.(25[0-5]|2[0-4][0-9]|[01]?[0-9][0-9]?)\b"
 
-        If String.IsNullOrEmpty(xmlip) OrElse Not Text.RegularExpressions.Regex.IsMatch(xmlip, pattern) Then
+        If String.IsNullOrEmpty(xmlip) OrElse Not Text.RegularExpressions.Regex.IsMatch(xmlip, g_patternIP) Then
             MsgBox("Cancelled. No valid IP.", vbExclamation)
             Return
         End If
@@ -174,7 +171,7 @@ Public Class XmlContainer
     Private Function GetSingleXmlFromIP(ipaddress As String, xmlname As String) As XElement
         Dim sampleUri As String = $"http://{ipaddress}/{xmlname}.xml"
         Dim resultatUri As Uri = Nothing
-        If System.Uri.TryCreate(sampleUri, UriKind.Absolute, resultatUri) = False Then
+        If Not Uri.TryCreate(sampleUri, UriKind.Absolute, resultatUri) Then
             MsgBox("Cancelled. Invalid IP!", vbExclamation)
             Return Nothing
         Else
@@ -207,18 +204,18 @@ Public Class XmlContainer
     Private Sub ControllerXml_Loaded() Handles Me.ControllerXmlsLoaded
         ' Each sequence holds the mainip values in document order. SequenceEqual needs the same
         ' count and order, so status [a, b] with settings [b, a] counts as a mismatch.
-        Dim xmlinstances As IEnumerable(Of String) = (m_rootModulesStatus?.Elements(XName.Get("module"))).Where(Function(mx) mx.XPathSelectElement("./status/name") IsNot Nothing).Select(Function(mx) New With {mx, .s = mx.@mainip}).Select(Function(c) c.s)
-        Dim xmlsettingsinstances As IEnumerable(Of String) = (m_rootModulesSettings?.Elements(XName.Get("settings"))).Where(Function(mx) mx.HasElements AndAlso mx.HasAttributes).Select(Function(mx) New With {mx, .s = mx.@mainip}).Select(Function(c) c.s)
+        Dim xmlinstances As IEnumerable(Of String) = (m_rootModulesStatus?.Elements("module")).Where(Function(mx) mx.XPathSelectElement("./status/name") IsNot Nothing).Select(Function(mx) mx.@mainip)
+        Dim xmlsettingsinstances As IEnumerable(Of String) = (m_rootModulesSettings?.Elements("settings")).Where(Function(mx) mx.HasElements AndAlso mx.HasAttributes).Select(Function(mx) mx.@mainip)
         m_deviceCategory = ModuleCategory.Controller
         If xmlinstances.SequenceEqual(xmlsettingsinstances) Then
-            Dim xml1 = m_rootModulesStatus?.Elements(XName.Get("module"))
-            Dim xml2 = (m_rootModulesSettings?.Elements(XName.Get("settings"))).Where(Function(mx) mx.HasElements AndAlso mx.HasAttributes).Select(Function(mx) mx)
+            Dim xml1 = m_rootModulesStatus?.Elements("module")
+            Dim xml2 = (m_rootModulesSettings?.Elements("settings")).Where(Function(mx) mx.HasElements AndAlso mx.HasAttributes)
             ' Each module is paired with every settings element sharing its mainip. Duplicate
             ' mainip values therefore add one entry per matching pair.
             For Each mx In xml1
                 For Each mysx In xml2
                     If mx.@mainip = mysx.@mainip Then
-                        ProcessNonController(mx.Elements(XName.Get("status")).First, mysx)
+                        ProcessNonController(mx.Elements("status").First, mysx)
                     End If
                 Next
             Next
