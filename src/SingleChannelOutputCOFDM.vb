@@ -108,9 +108,9 @@ Public Class SingleChannelOutputCOFDM
             ' Pairs each settings ip_rx with the status channel that has the same num attribute.
             ' This is a full cross join and is rebuilt on every property read.
             Dim inputs = From setEl In setEls
-                    From statEl In statEls
-                    Where setEl.@num = statEl.@num
-                    Select New SingleChannelInputIPRX(statEl, setEl)
+                         From statEl In statEls
+                         Where setEl.@num = statEl.@num
+                         Select New SingleChannelInputIPRX(statEl, setEl)
 
             Dim input As SingleChannelInputIPRX = inputs?.Where(Function(el) el.AliasFull = Me.AliasFull).FirstOrDefault()
 
@@ -138,9 +138,9 @@ Public Class SingleChannelOutputCOFDM
             End If
 
             Dim inputs = From setEl In setEls
-                    From statEl In statEls
-                    Where setEl.@num = statEl.@num
-                    Select New SingleChannelInputIPRX(statEl, setEl)
+                         From statEl In statEls
+                         Where setEl.@num = statEl.@num
+                         Select New SingleChannelInputIPRX(statEl, setEl)
 
             Dim input = inputs?.Where(Function(el) el.AliasFull = Me.AliasFull).FirstOrDefault()
 
